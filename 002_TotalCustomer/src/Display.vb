@@ -71,6 +71,13 @@ Module Display
 
     Public Class Blackout
         ''' <summary>
+        ''' Passed by the settings screens as the overlay's size adjustment.
+        ''' </summary>
+        Public Enum BlackOutOpacity
+            Med = 4
+        End Enum
+
+        ''' <summary>
         ''' Covers a native window by its screen rectangle, shifted up and left by
         ''' inLocationAdjust. Returns the overlay handle, or IntPtr.Zero on any failure; pass
         ''' that handle to Dispose.

@@ -31,6 +31,7 @@ Public Class IdentificationCard
 #Region "Public Enumerations"
     Public Enum AuthType
         AutoProcess
+        MagStripe = AutoProcess
         ManualEntry
         Override
         Cancel
