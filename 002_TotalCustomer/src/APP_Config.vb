@@ -197,7 +197,7 @@ Module APP_Config
                         PropagationFlags.None,
                         AccessControlType.Allow))
         ' If changing the permissions throws, CreateConfigFile's Catch skips writing the config
-        ' file entirely.
+        ' file entirely, unless the platform has no access-control lists.
         dInfo.SetAccessControl(dSecurity)
         '===============================================================================================
     End Sub
@@ -212,7 +212,12 @@ Module APP_Config
         Try
             '==========================================================================================
             'Set the Everyone rules so that anyone can create config files in ProgramData
-            SetBaseDirPermissions()
+            ' A platform without access-control lists has no such rules to set, and the file is
+            ' still written.
+            Try
+                SetBaseDirPermissions()
+            Catch ex As PlatformNotSupportedException
+            End Try
 
             '==========================================================================================
             'Create the Total Customer config file

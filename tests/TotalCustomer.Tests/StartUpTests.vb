@@ -1,0 +1,49 @@
+Imports System.Xml
+Imports Intuit.RSG.AddonContracts
+Imports Xunit
+
+Public Class StartUpTests
+
+    Private Shared Function SideButton(ByVal service As TestService) As IAccessPoint
+        Return Compose(service).GetExports(Of IAccessPoint, IDictionary(Of String, Object))().
+            First(Function(e) CType(e.Metadata("AccessPoint"), POSAccessPoint) = POSAccessPoint.SideSettingsButton).Value
+    End Function
+
+    <Fact>
+    Public Sub SideButtonWritesSettingsAndDataFileAndLicenceStaysRefused()
+        If IO.File.Exists(configFileFullPath) Then IO.File.Delete(configFileFullPath)
+        LicenceIsValid = True
+
+        Dim button As IAccessPoint = SideButton(New TestService)
+
+        Assert.Equal("Ability Total Customer", button.Caption)
+        Assert.Equal("True", cfgGet(configFileFullPath, "FirstRun"))
+        Assert.Equal("400", cfgGet(configFileFullPath, "ScanPromptTimeout"))
+        Dim data As String = cfgGet(configFileFullPath, "TCDatafile")
+        Assert.True(IO.File.Exists(data))
+        Using conn As New System.Data.SQLite.SQLiteConnection("Data Source=" & data & ";")
+            conn.Open()
+            Using cmd As New System.Data.SQLite.SQLiteCommand("SELECT COUNT(*) FROM sqlite_master WHERE name='AgeVerifications'", conn)
+                Assert.Equal(1L, CLng(cmd.ExecuteScalar()))
+            End Using
+        End Using
+        Assert.False(LicenceIsValid)
+    End Sub
+
+    <Fact>
+    Public Sub OlderSettingsFileIsUpgradedKeepingItsValues()
+        ResetSettings()
+        Dim doc As New XmlDocument
+        doc.Load(configFileFullPath)
+        doc.DocumentElement.RemoveChild(doc.GetElementsByTagName("RenewalMemberPrompt")(0))
+        doc.GetElementsByTagName("GlobalAge")(0).InnerText = "25"
+        doc.Save(configFileFullPath)
+
+        Assert.True(APP_Config.ValidateAppConfig(ConfigFilePath, configFileName))
+
+        Assert.True(IO.File.Exists(ConfigFilePath & "TotalCustomerOld.config"))
+        Assert.Equal("25", cfgGet(configFileFullPath, "GlobalAge"))
+        Assert.StartsWith("Your membership expired", cfgGet(configFileFullPath, "RenewalMemberPrompt"))
+    End Sub
+
+End Class
