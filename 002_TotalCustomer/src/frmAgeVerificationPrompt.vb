@@ -38,6 +38,12 @@ Public Class frmAgeVerificationPrompt
         txtGetScan.Focus()
     End Sub
 
+    Private Sub frmAgeVerificationPrompt_VisibleChanged(sender As Object, e As EventArgs) Handles MyBase.VisibleChanged
+        ' The caller shows and hides the form before ShowDialog, and Mono then counts it among the
+        ' forms that a modal dialog disables.
+        If Visible AndAlso Modal Then Enabled = True
+    End Sub
+
     Private Sub frmAgeVerificationPrompt_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
         _timer.Dispose()
     End Sub

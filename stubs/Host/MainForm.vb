@@ -140,25 +140,12 @@ Public Class MainForm
         _receipt.SetFieldValue(Of String)("BillToLookup", If(listID = 0, String.Empty, listID.ToString()))
     End Sub
 
-    ''' <summary>
-    ''' The handlers' answer is handled as the host would: an item number or name adds the item, a
-    ''' customer ID puts the customer on the receipt; "" means the add-on took the scan.
-    ''' </summary>
     Private Sub txtScan_KeyDown(sender As Object, e As KeyEventArgs)
         If e.KeyCode <> Keys.Enter Then Return
         e.SuppressKeyPress = True
-        Dim result As String = _addons.HandleScan(txtScan.Text, If(rbItem.Checked, POSScanType.Item, POSScanType.Contact))
+        Dim message As String = _addons.Scan(txtScan.Text, If(rbItem.Checked, POSScanType.Item, POSScanType.Contact), _receipt, _service.Store)
         txtScan.Clear()
-        If result = String.Empty Then Return
-        Dim item As XElement = _service.Store.Items.FirstOrDefault(Function(i) CStr(i.Element("ItemNumber")) = result OrElse String.Equals(CStr(i.Element("Desc1")), result, StringComparison.OrdinalIgnoreCase))
-        Dim customer As XElement = _service.Store.Customers.FirstOrDefault(Function(c) CStr(c.Element("CustomerID")) = result)
-        If item IsNot Nothing Then
-            _receipt.AddItem(CLng(item.Element("ListID")))
-        ElseIf customer IsNot Nothing Then
-            _receipt.SetFieldValue(Of Long)("BillToLookup", CLng(customer.Element("ListID")))
-        Else
-            _service.ShowMessage(String.Format("""{0}"" was not found.", result))
-        End If
+        If message <> String.Empty Then _service.ShowMessage(message)
     End Sub
 
     Private Sub cbEditCustomer_SelectedIndexChanged(sender As Object, e As EventArgs)

@@ -9,6 +9,7 @@ Module Program
         Dim baseDir As String = AppDomain.CurrentDomain.BaseDirectory
         Dim service As New PosService(PosStore.Load(Path.Combine(baseDir, "store.xml")))
         Dim addons As New AddonHost(service, Path.Combine(baseDir, "TotalCustomer.dll"))
+        addons.Load()
         Application.Run(New MainForm(service, addons))
         addons.Dispose()
     End Sub

@@ -4,17 +4,14 @@ Imports Xunit
 
 Public Class StartUpTests
 
-    Private Shared Function SideButton(ByVal service As TestService) As IAccessPoint
-        Return Compose(service).GetExports(Of IAccessPoint, IDictionary(Of String, Object))().
-            First(Function(e) CType(e.Metadata("AccessPoint"), POSAccessPoint) = POSAccessPoint.SideSettingsButton).Value
-    End Function
-
     <Fact>
     Public Sub SideButtonWritesSettingsAndDataFileAndLicenceStaysRefused()
         If IO.File.Exists(configFileFullPath) Then IO.File.Delete(configFileFullPath)
         LicenceIsValid = True
 
-        Dim button As IAccessPoint = SideButton(New TestService)
+        Dim host As ExampleHost.AddonHost = NewHost(New QuietService)
+        host.LoadAccessPoints()
+        Dim button As IAccessPoint = host.AccessPoints(0)
 
         Assert.Equal("Ability Total Customer", button.Caption)
         Assert.Equal("True", cfgGet(configFileFullPath, "FirstRun"))

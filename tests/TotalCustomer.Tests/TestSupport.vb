@@ -1,57 +1,56 @@
-Imports System.ComponentModel.Composition
-Imports System.ComponentModel.Composition.Hosting
-Imports System.Reactive.Subjects
+Imports ExampleHost
 Imports Intuit.RSG.AddonContracts
-Imports Intuit.RSG.AddonContracts.Host
 Imports Xunit
 
 ' The settings file sits at one fixed path, so the tests run one after another.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-''' <summary>
-''' A point-of-sale service for tests: documents are pushed through Changes, requests are answered
-''' by Answer (empty by default), and messages are kept.
-''' </summary>
-Public Class TestService
-    Implements IPOSService
-    Public ReadOnly Changes As New Subject(Of IPOSEntity)
+''' <summary>The example host's service over a fresh copy of its store; messages are kept, not shown.</summary>
+Public Class QuietService
+    Inherits PosService
     Public ReadOnly Messages As New List(Of String)
-    Public Answer As Func(Of String, String) = Function(request) String.Empty
 
-    Public ReadOnly Property WhenDocumentChanged As IObservable(Of IPOSEntity) Implements IPOSService.WhenDocumentChanged
-        Get
-            Return Changes
-        End Get
-    End Property
-
-    Public Function ProcessQBPOSXMLRequest(request As String) As String Implements IPOSService.ProcessQBPOSXMLRequest
-        Return Answer(request)
-    End Function
-
-    Public Sub ShowMessage(message As String) Implements IPOSService.ShowMessage
-        Messages.Add(message)
+    Public Sub New()
+        MyBase.New(PosStore.Load(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "store.xml")))
     End Sub
 
-    Public Function HasRight(right As Right) As Boolean Implements IPOSService.HasRight
-        Return True
-    End Function
+    Public Overrides Sub ShowMessage(message As String)
+        Messages.Add(message)
+    End Sub
 End Class
 
 Friend Module TestSupport
 
+    ''' <summary>The add-on composed by the example host over this service.</summary>
+    Function NewHost(ByVal service As PosService) As AddonHost
+        Return New AddonHost(service, GetType(TotalCustomer_SideSettingsButton).Assembly.Location)
+    End Function
+
     ''' <summary>
-    ''' Composes the add-on as the host does: a catalog over its assembly and the service exported
-    ''' into the container.
+    ''' Begins behind the licence check (the licensing stand-in always refuses): the globals the
+    ''' jobs read are set here, then the host creates the scan handlers and add-ons.
     ''' </summary>
-    Function Compose(ByVal service As IPOSService) As CompositionContainer
-        Dim container As New CompositionContainer(New AssemblyCatalog(GetType(TotalCustomer_SideSettingsButton).Assembly))
-        container.ComposeExportedValue(Of IPOSService)(service)
-        Return container
+    Function HostBehindLicence(ByVal service As PosService) As AddonHost
+        LicenceIsValid = True
+        IsEnabled = True
+        g_idcard = Nothing
+        g_cardstring = String.Empty
+        Dim host As AddonHost = NewHost(service)
+        host.LoadScanHandlers()
+        host.LoadAddons()
+        Return host
+    End Function
+
+    Function NewReceipt(ByVal service As PosService, Optional ByVal docSID As Long = 7001) As Receipt
+        Dim receipt As New Receipt(service.Store, docSID)
+        service.Track(receipt)
+        Return receipt
     End Function
 
     ''' <summary>Writes a fresh settings file with its defaults, then the given values.</summary>
     Sub ResetSettings(ParamArray settings As String())
         If IO.File.Exists(configFileFullPath) Then IO.File.Delete(configFileFullPath)
+        If IO.File.Exists(ConfigFilePath & "TotalCustomerOld.config") Then IO.File.Delete(ConfigFilePath & "TotalCustomerOld.config")
         APP_Config.ValidateAppConfig(ConfigFilePath, configFileName)
         For i As Integer = 0 To settings.Length - 1 Step 2
             cfgSet(configFileFullPath, settings(i), settings(i + 1))
@@ -66,10 +65,43 @@ Friend Module TestSupport
         Return path
     End Function
 
+    Function RowCount(ByVal dataFile As String) As Integer
+        Return APP_Data.clsData.AgeVerificationHistory(dataFile, Date.Today, Date.Today, False).Rows.Count
+    End Function
+
     Function ParseCard(ByVal data As String) As IdentificationCard
         Dim card As New IdentificationCard
         Assert.True(card.ParseData(data, False, False, False))
         Return card
     End Function
+
+    ''' <summary>
+    ''' Answers a dialog shown on this thread the way a person would: a timer, ticking inside the
+    ''' dialog's message loop, finds the first visible form of type T that matches and answers it.
+    ''' </summary>
+    Sub Answer(Of T As Form)(ByVal answerIt As Action(Of T), Optional ByVal matches As Func(Of T, Boolean) = Nothing)
+        Dim answered As T = Nothing
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   If answered IsNot Nothing Then
+                                       ' Ticks on until the dialog's loop has seen it close.
+                                       If answered.IsDisposed OrElse Not answered.Visible Then timer.Dispose()
+                                       Return
+                                   End If
+                                   answered = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso (matches Is Nothing OrElse matches(f)))
+                                   If answered IsNot Nothing Then answerIt(answered)
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>A manual entry on the age prompt for someone born on that day.</summary>
+    Sub AnswerAgePromptManually(ByVal birthDate As Date)
+        Answer(Of frmAgeVerificationPrompt)(Sub(prompt)
+                                                 prompt.ShowManualEntry()
+                                                 prompt.txtBirthDate.Text = birthDate.ToString("MM\/dd\/yyyy")
+                                                 prompt.txtIDNumber.Text = "D1234"
+                                                 prompt.AcceptManualEntry()
+                                             End Sub)
+    End Sub
 
 End Module
