@@ -105,3 +105,40 @@ Friend Module TestSupport
     End Sub
 
 End Module
+
+Friend Module DialogsOnOtherThreads
+
+    ''' <summary>
+    ''' Answers a message box that a worker thread of the add-on shows: it is looked for from here
+    ''' and answered on its own thread.
+    ''' </summary>
+    Sub AnswerMessageBoxOnAnyThread(ByVal caption As String, ByVal result As System.Windows.Forms.DialogResult)
+        Dim watcher As New Threading.Thread(Sub()
+                                                Dim deadline As Date = Date.Now.AddSeconds(20)
+                                                While Date.Now < deadline
+                                                    Try
+                                                        Dim box As Form = Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Text = caption)
+                                                        If box IsNot Nothing Then
+                                                            box.Invoke(Sub() box.DialogResult = result)
+                                                            Return
+                                                        End If
+                                                    Catch ex As InvalidOperationException
+                                                    End Try
+                                                    Threading.Thread.Sleep(100)
+                                                End While
+                                            End Sub) With {.IsBackground = True}
+        watcher.Start()
+    End Sub
+
+    ''' <summary>Waits up to 20 s for a condition that a worker thread makes true.</summary>
+    Function WaitFor(ByVal condition As Func(Of Boolean)) As Boolean
+        Dim deadline As Date = Date.Now.AddSeconds(20)
+        While Date.Now < deadline
+            If condition() Then Return True
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+        Return condition()
+    End Function
+
+End Module
