@@ -18,7 +18,6 @@ Public Class obj_Customer
     Public Property BillingCity As String = String.Empty
     Public Property BillingState As String = String.Empty
     Public Property BillingPostal As String = String.Empty
-    Public Property ShippingState As String = String.Empty
     ''' <summary>
     ''' obj_CustomFields items, one per DataExtRet.
     ''' </summary>
@@ -45,7 +44,6 @@ Public Class obj_Customer
         BillingCity = Text(inXNode, "BillAddress/City")
         BillingState = Text(inXNode, "BillAddress/State")
         BillingPostal = Text(inXNode, "BillAddress/PostalCode")
-        ShippingState = Text(inXNode, "ShipAddress/State")
         If FullName.Length = 0 Then FullName = (FirstName & " " & LastName).Trim
         DisplayName = If(FullName.Length > 0, FullName, CompanyName)
         For Each xExt As XmlNode In inXNode.SelectNodes("DataExtRet")

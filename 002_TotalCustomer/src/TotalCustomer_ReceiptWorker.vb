@@ -927,7 +927,7 @@ Public Class TotalCustomer_ReceiptWorker
 
         ChangeArgumentsRequest.Append("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""3.0""?>")
         ChangeArgumentsRequest.Append("<QBPOSXML><QBPOSXMLMsgsRq onError = ""stopOnError"">")
-        ChangeArgumentsRequest.AppendFormat("<CustomerModRq><CustomerMod><TxnID>{0}</TxnID>", CustomerListID)
+        ChangeArgumentsRequest.AppendFormat("<CustomerModRq><CustomerMod><ListID>{0}</ListID>", CustomerListID)
         ' Boolean.ToString gives "True" or "False", lowered for the XML value.
         ChangeArgumentsRequest.AppendFormat("<IsRewardsMember>{0}</IsRewardsMember>", RewardsCustomer.ToString.ToLower)
         ChangeArgumentsRequest.Append("<IncludeRetElement>ListID</IncludeRetElement>")

@@ -148,7 +148,7 @@ Public Class frmCustomerVendorMatch
         customer.DisplayName = customer.FullName
         customer.BillingStreet = _idcard.Addr1
         customer.BillingCity = _idcard.City
-        customer.ShippingState = _idcard.State
+        customer.BillingState = _idcard.State
         customer.BillingPostal = _idcard.Zip
 
         If Not CustomField Is Nothing Then

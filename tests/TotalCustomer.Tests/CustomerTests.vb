@@ -10,7 +10,6 @@ Public Class CustomerTests
         doc.LoadXml("<CustomerRet><ListID>42</ListID><CustomerID>C-7</CustomerID><FirstName>Ann</FirstName><LastName>Lee</LastName>" &
                     "<CompanyName>Lee Ltd</CompanyName><EMail>a@b.c</EMail><Phone>555</Phone><Notes>n</Notes>" &
                     "<BillAddress><Street>1 Main St</Street><City>Springfield</City><State>IL</State><PostalCode>62704</PostalCode></BillAddress>" &
-                    "<ShipAddress><State>WI</State></ShipAddress>" &
                     "<DataExtRet><OwnerID>0</OwnerID><DataExtName>BirthDate</DataExtName><DataExtValue>1/15/1990</DataExtValue></DataExtRet>" &
                     "<DataExtRet><OwnerID>0</OwnerID><DataExtName>Eyes</DataExtName><DataExtValue>BLU</DataExtValue></DataExtRet></CustomerRet>")
 
@@ -21,7 +20,6 @@ Public Class CustomerTests
         Assert.Equal("Ann Lee", customer.DisplayName)
         Assert.Equal("Springfield", customer.BillingCity)
         Assert.Equal("62704", customer.BillingPostal)
-        Assert.Equal("WI", customer.ShippingState)
         Assert.Equal(2, customer.CustomFields.Count)
         Dim eyes As obj_CustomFields = customer.CustomFields(2)
         Assert.Equal("Eyes", eyes.FieldName)
