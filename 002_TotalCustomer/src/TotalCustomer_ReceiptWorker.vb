@@ -7,6 +7,7 @@ Imports Intuit.RSG.AddonContracts
 Imports Intuit.RSG.AddonContracts.Host
 Imports System.Xml
 Imports System.Runtime.InteropServices
+Imports Microsoft.AspNet.SignalR.Client
 
 ''' <summary>
 ''' Receipt-area add-on exported through MEF. The host passes IPOSService to New, but the imported
@@ -95,7 +96,16 @@ Public Class TotalCustomer_ReceiptWorker
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Listens to the customer display's hub; disposing tcSub closes the connection.
+    ''' </summary>
     Private Sub ConnectToSignalRServer()
+        Dim hub As New HubConnection(APP_Config.cfgGet(APP_Globals.configFileFullPath, "SignalRHubAddress"))
+        Dim proxy As IHubProxy = hub.CreateHubProxy("TotalCustomerHub")
+        proxy.On(Of TotalCustomerMessage)("TotalCustomerMessage", AddressOf OnTotalCustomerMessage)
+        proxy.On(Of DialogResult)("DialogResult", AddressOf DialogResultReceived)
+        tcSub = hub
+        hub.Start().Wait()
     End Sub
     ''' <summary>
     ''' Only fields that carry a value overwrite the flags. An absent field leaves the current

@@ -79,6 +79,7 @@ Public Class HostJobTests
         Dim service As New QuietService
         HostBehindLicence(service)
         Dim receipt As Receipt = NewReceipt(service)
+        LetCustomerCheckFinish()
 
         AnswerMessageBoxOnAnyThread("Contoso Total Customer", System.Windows.Forms.DialogResult.Yes)
         receipt.SetFieldValue(Of Long)("BillToLookup", 3001)
@@ -91,6 +92,7 @@ Public Class HostJobTests
         HostBehindLicence(blocked)
         Dim second As Receipt = NewReceipt(blocked)
         second.AddItem(Milk)
+        LetCustomerCheckFinish()
         second.SetFieldValue(Of Long)("BillToLookup", 3001)
         Assert.True(WaitFor(Function() Not second.Items.Any()))
         Assert.Contains("Any items already selected will be removed", Assert.Single(blocked.Messages))

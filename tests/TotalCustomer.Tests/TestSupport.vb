@@ -130,6 +130,14 @@ Friend Module DialogsOnOtherThreads
         watcher.Start()
     End Sub
 
+    ''' <summary>
+    ''' The membership check of a receipt's customer ends on a worker thread, reading the worker's
+    ''' fields; the next customer change waits for it as a cashier would.
+    ''' </summary>
+    Sub LetCustomerCheckFinish()
+        Threading.Thread.Sleep(500)
+    End Sub
+
     ''' <summary>Waits up to 20 s for a condition that a worker thread makes true.</summary>
     Function WaitFor(ByVal condition As Func(Of Boolean)) As Boolean
         Dim deadline As Date = Date.Now.AddSeconds(20)
