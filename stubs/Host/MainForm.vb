@@ -1,5 +1,6 @@
 ' The example host's window (a stand-in for the point-of-sale program's screens): the add-on's
 ' buttons, a scan box, the open receipt and a customer edit area.
+Imports System.Reflection
 Imports System.Xml.Linq
 Imports Intuit.RSG.AddonContracts
 
@@ -65,6 +66,25 @@ Public Class MainForm
         AddHandler txtZip.TextChanged, Sub() _customer?.SetFieldString("ZIP", txtZip.Text)
 
         NewReceipt()
+        AddHandler Application.Idle, AddressOf EnableAfterDisposedDialogs
+    End Sub
+
+    ' Under Mono, an add-on dialog that ends by disposing itself inside ShowDialog leaves this window
+    ' disabled, and the setup interview's modal loop goes on running (its quit message goes to the
+    ' destroyed window). On Windows the loop ends and the window is enabled again; the host does the
+    ' same: it quits such a loop through a live form (reading its Handle creates the window the
+    ' message goes to), and enables itself once no modal dialog is open.
+    Private ReadOnly _loopEnder As New Form
+    Private Sub EnableAfterDisposedDialogs(sender As Object, e As EventArgs)
+        Const Members As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance
+        Dim thread As Object = GetType(Application).GetNestedType("MWFThread", Members).GetProperty("Current", Members).GetValue(Nothing)
+        Dim context As ApplicationContext = CType(thread.GetType().GetProperty("Context", Members).GetValue(thread), ApplicationContext)
+        If context?.MainForm IsNot Nothing AndAlso context.MainForm.IsDisposed AndAlso _loopEnder.Handle <> IntPtr.Zero Then
+            context.MainForm = _loopEnder
+            context.ExitThread()
+        ElseIf Not Enabled AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal) Then
+            Enabled = True
+        End If
     End Sub
 
     Private Shared Function Row(ParamArray controls As Control()) As FlowLayoutPanel
