@@ -51,6 +51,27 @@ Public Class HostJobTests
     End Sub
 
     <Fact>
+    Public Sub ScanIdButtonPutsTheSwipedCustomerOnTheReceipt()
+        ResetSettings("EnableInstantCustomer", "True", "ScanPromptTimeout", "300")
+        Dim service As New QuietService
+        Dim buttons As AddonHost = NewHost(service)
+        buttons.LoadAccessPoints()
+        HostBehindLicence(service)
+        Dim receipt As Receipt = NewReceipt(service)
+
+        ' The card reader types into the prompt's box, a key press per character.
+        Dim onKeyPress As Reflection.MethodInfo = GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Answer(Of frmInstantCustomerPrompt)(Sub(prompt)
+                                                For Each c As Char In Swipe("LEE", "ANN", "555000111")
+                                                    onKeyPress.Invoke(prompt.txtGetScan, {New KeyPressEventArgs(c)})
+                                                Next
+                                            End Sub)
+        Answer(Of frmCustomerVendorMatch)(Sub(match) match.btnUse.PerformClick())
+        buttons.AccessPoints.Single(Function(p) p.Caption = "Scan ID").Execute(Nothing)
+        Assert.Equal(3001L, receipt.GetFieldValue(Of Long)("BillToCustSID"))
+    End Sub
+
+    <Fact>
     Public Sub PurchaseHistoryOverTheLimitTrimsOrRemovesTheLine()
         ResetSettings("EnablePurchasingLimits", "True", "EnableLimitNumber", "True", "PurchasingLimitsNumber", "3",
                       "PurchasingLimitsTimeLength", "Day", "AllowOverrideLimitedPurchasing", "False")
