@@ -43,4 +43,24 @@ Public Class StartUpTests
         Assert.StartsWith("Your membership expired", cfgGet(configFileFullPath, "RenewalMemberPrompt"))
     End Sub
 
+    <Fact>
+    Public Sub SetupInterviewSaveMovesTheDataFileAndSavesThePages()
+        ResetSettings()
+        Dim oldFile As String = NewDataFile()
+        Dim newFile As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".acdf")
+        Dim wizard As New frmSetupInterview
+        wizard.Show()
+        GeneralOptions.txtDatafile.Text = newFile
+        GeneralOptions.ckEnableMembership.Checked = True
+
+        AnswerMessageBoxOnAnyThread("Change Datafile Location", System.Windows.Forms.DialogResult.Yes)
+        wizard.btnSave.PerformClick()
+
+        Assert.True(wizard.IsDisposed)
+        Assert.True(IO.File.Exists(newFile))
+        Assert.False(IO.File.Exists(oldFile))
+        Assert.Equal(newFile, cfgGet(configFileFullPath, "TCDatafile"))
+        Assert.Equal("True", cfgGet(configFileFullPath, "EnableMembership"))
+    End Sub
+
 End Class
