@@ -34,7 +34,7 @@ Public Class ZipServer
         End Get
     End Property
 
-    ''' <summary>How many requests were answered.</summary>
+    ''' <summary>How many requests were read.</summary>
     Public ReadOnly Property Requests As Integer
         Get
             Return _requests
@@ -62,10 +62,10 @@ Public Class ZipServer
             Dim content As Byte() = Encoding.UTF8.GetBytes(Lookup(url).ToString())
             Dim status As String = If(url.Contains("/RestService/GetZipCodeInfo/"), "200 OK", "404 Not Found")
             Dim head As Byte() = Encoding.ASCII.GetBytes(String.Format("HTTP/1.1 {0}{2}Content-Type: application/xml; charset=utf-8{2}Content-Length: {1}{2}Connection: close{2}{2}", status, content.Length, vbCrLf))
+            Threading.Interlocked.Increment(_requests) ' counted before the client can read its answer
             stream.Write(head, 0, head.Length)
             stream.Write(content, 0, content.Length)
         End Using
-        Threading.Interlocked.Increment(_requests)
         client.Close()
     End Sub
 
