@@ -11,6 +11,7 @@ Module Display
             Dim graphics As Graphics = Graphics.FromImage(bitmap)
 
             graphics.DrawImage(src, 0, 0, bitmap.Width - 2, bitmap.Height - 2)
+            graphics.Dispose()
 
             Return bitmap
         Catch ex As Exception

@@ -118,7 +118,7 @@ Public Class TotalCustomerReceiptButton
                 APP_Globals.g_cardstring = tmp
 
             End If
-            APP_Globals.InstantCustomerPrompt.Dispose()
+            If APP_Globals.InstantCustomerPrompt IsNot Nothing Then APP_Globals.InstantCustomerPrompt.Dispose()
             Display.Blackout.Dispose(s, APP_Globals.POS_hWnd)
         Catch ex As Exception
             APP_Common.WriteLog(" --- QBPOSAddon.TotalCustomerReceiptButton.Execute() --- " & ex.Message, APP_Common.POSLoggerSeverity.Error)

@@ -48,7 +48,7 @@ Public Class TotalCustomer_SideSettingsButton
 
                 ' A failed database check only shows a warning. The add-on stays enabled.
                 If Not APP_Data.clsData.dbValidates(APP_Config.cfgGet(APP_Globals.configFileFullPath, "TCDatafile"), "Total Customer") Then
-                    MsgBox(String.Format("Northwind Total Customer is unable to connect to it's database. Please make sure you have access to {0}.", APP_Globals.configFileFullPath))
+                    MsgBox(String.Format("Northwind Total Customer is unable to connect to it's database. Please make sure you have access to {0}.", APP_Config.cfgGet(APP_Globals.configFileFullPath, "TCDatafile")))
                 End If
 
                 'Start Licensing
@@ -142,10 +142,10 @@ Public Class TotalCustomer_SideSettingsButton
             frmDte.ShowDialog()
             Dim StartDte As DateTime = frmDte.StartDte
             Dim EndDte As DateTime = frmDte.EndDte
+            frmDte.Dispose()
 
             ' A StartDte of DateTime.MinValue is treated as no range chosen, and no report runs.
             If StartDte <> DateTime.MinValue Then
-                frmDte.Dispose()
 
                 Dim VW As New DataDynamics.ActiveReports.Viewer.Viewer()
                 Dim X As New rptRejectedSales(StartDte, EndDte)
@@ -159,6 +159,8 @@ Public Class TotalCustomer_SideSettingsButton
                 F.Text = "Rejected Sales Report"
                 F.Size = New Size(900, 700)
                 F.ShowDialog()
+                F.Dispose()
+                X.Dispose()
             End If
 
         Catch ex As Exception
@@ -191,6 +193,8 @@ Public Class TotalCustomer_SideSettingsButton
                 F.Text = "Age Verification Report"
                 F.Size = New Size(900, 700)
                 F.ShowDialog()
+                F.Dispose()
+                X.Dispose()
             End If
         Catch ex As Exception
             APP_Common.WriteLog(" --- QBPOSAddon.SideSettingsButton.ShowRecordedScans() --- " & ex.Message, APP_Common.POSLoggerSeverity.Error)

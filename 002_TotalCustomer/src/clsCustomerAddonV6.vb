@@ -96,9 +96,12 @@ Public Class CustomerEditState
 
                 ' The body is decoded as Windows-1252 whatever charset the server declares.
                 enc = Encoding.GetEncoding(1252)
-                Dim respStream As New StreamReader(response.GetResponseStream, enc)
-                Dim zipData As String = respStream.ReadToEnd
-                respStream.Close()
+                Dim zipData As String
+                ' Using closes the stream, and with it the connection, even when the read fails.
+                Using respStream As New StreamReader(response.GetResponseStream, enc)
+                    zipData = respStream.ReadToEnd
+                    respStream.Close()
+                End Using
                 response.Close()
                 Dim xmlDoc As New XmlDocument
                 ' With no resolver, DTDs or external entities in the response are not fetched.

@@ -48,6 +48,8 @@ Public Class frmCustomerVendorMatch
 
         ' gradient border
         e.Graphics.DrawRectangle(borderPen, New Rectangle(Me.ClientRectangle.Location.X + 1, Me.ClientRectangle.Location.Y, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 1))
+        borderPen.Dispose()
+        bg.Dispose()
         bg = Nothing
     End Sub
 
@@ -81,6 +83,7 @@ Public Class frmCustomerVendorMatch
 
             If _idcard Is Nothing Then
                 Me.Dispose()
+                Exit Sub
             End If
             ' FillForm must run before FillRecords. It sets lblRecordType from DefaultSearchList,
             ' and FillRecords and the Use buttons branch on that text.
@@ -421,6 +424,7 @@ Public Class frmCustomerVendorMatch
                     lbRecords.SelectedItem = cust.Output
                     lbRecords_SelectedIndexChanged(sender, e)
                 End If
+                cust.Dispose()
             End With
         Catch ex As Exception
             WriteLog("TotalCustomer.frmCustomerVendorMatch.ShowCustomerEditScreen() " & ex.Message, POSLoggerSeverity.Error)

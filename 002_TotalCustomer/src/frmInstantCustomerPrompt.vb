@@ -31,7 +31,10 @@ Class frmInstantCustomerPrompt
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
         Dim linearBrush As New LinearGradientBrush(New Point(0, lblHeader.Height), New Point(0, Me.Height), Color.Gray, Color.LightGray)
         e.Graphics.FillRectangle(linearBrush, Me.ClientRectangle)
-        e.Graphics.DrawRectangle(New Pen(Color.LightGray, 2), New Rectangle(Me.ClientRectangle.Location.X + 1, Me.ClientRectangle.Location.Y, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 1))
+        Using borderPen As New Pen(Color.LightGray, 2)
+            e.Graphics.DrawRectangle(borderPen, New Rectangle(Me.ClientRectangle.Location.X + 1, Me.ClientRectangle.Location.Y, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 1))
+        End Using
+        linearBrush.Dispose()
         linearBrush = Nothing
     End Sub
 
@@ -49,8 +52,8 @@ Class frmInstantCustomerPrompt
             _FocusTimer.Start()
         End If
 
-        ' The config value replaces the 400 ms default.
-        ScanPromptTimeout = CInt(cfgGet(APP_Globals.configFileFullPath, "ScanPromptTimeout"))
+        ' A numeric config value replaces the 400 ms default.
+        If IsNumeric(cfgGet(APP_Globals.configFileFullPath, "ScanPromptTimeout")) Then ScanPromptTimeout = CInt(cfgGet(APP_Globals.configFileFullPath, "ScanPromptTimeout"))
     End Sub
 
     Private Sub frmInstantCustomerPrompt_Shown(sender As Object, e As EventArgs) Handles Me.Shown

@@ -43,9 +43,10 @@ Public Class rptAgeVerifications
             ' If this cast or a later one throws, the error is only logged and the rest of this
             ' row is not set.
             Dim LicNumber As String = CStr(Me.DataLayer.Fields("LicNum").Value)
-            If LicNumber.Length > 2 Then
+            If LicNumber.Length > 4 Then
                 ' Keeps the first two and last two characters and replaces the middle with X, so
-                ' the length is unchanged. For example, "A1234567" becomes "A1XXXX67".
+                ' the length is unchanged. For example, "A1234567" becomes "A1XXXX67". A number of
+                ' four characters or fewer has no middle and is printed as it is.
                 Me.txtCardNumber.Text = Microsoft.VisualBasic.Left(LicNumber, 2) & Microsoft.VisualBasic.Right(LicNumber, 2).PadLeft(LicNumber.Length - 2, "X"c)
             Else
                 Me.txtCardNumber.Text = LicNumber
