@@ -65,7 +65,7 @@ Module APP_Common
         If myAsmVersion Is Nothing Then
             myAsmVersion = Reflection.Assembly.GetExecutingAssembly.GetName.Version
         End If
-        Return String.Format("{0}.{1}.{2}.{3}", myAsmVersion.Major.ToString, myAsmVersion.Minor.ToString, myAsmVersion.Build, myAsmVersion.MinorRevision.ToString)
+        Return String.Format("{0}.{1}.{2}.{3}", myAsmVersion.Major.ToString, myAsmVersion.Minor.ToString, myAsmVersion.Build, myAsmVersion.Revision.ToString)
     End Function
 
     Public Function GetAssemblyName() As String
@@ -163,7 +163,7 @@ Module APP_Common
             ' Any month not listed here, including invalid ones, falls through to 31.
             If CDbl(mnth) = 9 OrElse CDbl(mnth) = 4 OrElse CDbl(mnth) = 6 OrElse CDbl(mnth) = 11 Then Return 30
             If CDbl(mnth) = 2 Then
-                If CDbl(yr) Mod 4 = 0 Then
+                If CDbl(yr) Mod 4 = 0 AndAlso (CDbl(yr) Mod 100 <> 0 OrElse CDbl(yr) Mod 400 = 0) Then
                     Return 29
                 Else
                     Return 28

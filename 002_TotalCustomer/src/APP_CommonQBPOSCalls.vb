@@ -92,7 +92,8 @@ Module APP_CommonQBPOSCalls
 
         Catch ex As Exception
             ' Every failure yields an XmlDocument with no root element, so callers cannot tell an
-            ' error from an empty result.
+            ' error from an empty result; the log can.
+            WriteLog("QBPOSAddon.ScanHandler.FilteredCustomerList() --- " & ex.Message, APP_Common.POSLoggerSeverity.Error)
             Return New XmlDocument
         End Try
     End Function
@@ -124,9 +125,11 @@ Module APP_CommonQBPOSCalls
             RequestXML.Append("</BillAddress>")
             RequestXML.Append("</CustomerMod></CustomerModRq></QBPOSXMLMsgsRq></QBPOSXML>")
 
-            ' The response is not read. True means only that the request was sent without an
-            ' exception.
-            _service.ProcessQBPOSXMLRequest(RequestXML.ToString)
+            ' A change the point of sale refuses (any status but 0) returns False, and no
+            ' personal data is written.
+            Dim resp As New XmlDocument
+            resp.LoadXml(_service.ProcessQBPOSXMLRequest(RequestXML.ToString))
+            If IsNullXML(resp.SelectSingleNode("//QBPOSXML/QBPOSXMLMsgsRs/CustomerModRs/@statusCode"), String.Empty) <> "0" Then Return False
 
             ' The setting is compared case-insensitively. "never save" skips the step, "prompt to
             ' save" asks the user, and any other value saves without asking.

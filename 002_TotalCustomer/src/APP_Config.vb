@@ -196,8 +196,7 @@ Module APP_Config
                         InheritanceFlags.ObjectInherit,
                         PropagationFlags.None,
                         AccessControlType.Allow))
-        ' If changing the permissions throws, CreateConfigFile's Catch skips writing the config
-        ' file entirely, unless the platform has no access-control lists.
+        ' If changing the permissions throws, CreateConfigFile still writes the config file.
         dInfo.SetAccessControl(dSecurity)
         '===============================================================================================
     End Sub
@@ -212,11 +211,11 @@ Module APP_Config
         Try
             '==========================================================================================
             'Set the Everyone rules so that anyone can create config files in ProgramData
-            ' A platform without access-control lists has no such rules to set, and the file is
-            ' still written.
+            ' A user without the right to change them, or a platform without access-control
+            ' lists, leaves the rules as they are, and the file is still written.
             Try
                 SetBaseDirPermissions()
-            Catch ex As PlatformNotSupportedException
+            Catch ex As Exception
             End Try
 
             '==========================================================================================

@@ -78,9 +78,10 @@ Module APP_Data
                         cmd.Parameters.AddWithValue("@StateISO", inIdentificationCard.StateISO)
                         cmd.Parameters.AddWithValue("@Zip", inIdentificationCard.Zip)
                         cmd.Parameters.AddWithValue("@LicNum", inIdentificationCard.CardNumber)
-                        ' Dates are passed as Date values and stored as text in the connection's
-                        ' DateTime format. AgeVerificationHistory converts DOB back to Date.
-                        cmd.Parameters.AddWithValue("@ExpDate", inIdentificationCard.ExpirationDate)
+                        ' The expiry is stored as the MM/dd/yyyy text built above, or "n/a" for a card
+                        ' without one. DOB is passed as a Date value and stored as text in the
+                        ' connection's DateTime format; AgeVerificationHistory converts it back.
+                        cmd.Parameters.AddWithValue("@ExpDate", ExpirationString)
                         cmd.Parameters.AddWithValue("@DOB", inIdentificationCard.BirthDate)
                         cmd.Parameters.AddWithValue("@Hair", inIdentificationCard.Hair)
                         cmd.Parameters.AddWithValue("@Eyes", inIdentificationCard.Eyes)
@@ -154,7 +155,7 @@ Module APP_Data
                 End If
 
                 WriteLog(" --- APP_Data.VerifyRecordedSalesReceiptNumber() RV returned " & result, POSLoggerSeverity.Info)
-
+                Return True
             Catch ex As Exception
                 WriteLog(" --- APP_Data.VerifyRecordedSalesReceiptNumber() " & ex.Message, POSLoggerSeverity.Info)
                 Return False
@@ -216,10 +217,10 @@ Module APP_Data
 
                             ' The age is the year difference, less one if the birthday had not yet
                             ' come that year. E.g. scanned 21 calendar years on but a week before
-                            ' the birthday gives 20. A 29 February birth date in a non-leap scan
-                            ' year makes New Date throw.
+                            ' the birthday gives 20. AddYears moves a 29 February birthday to 28
+                            ' February in a non-leap scan year, as the rejected sales report does.
                             DOByear = dtDateScanned.Year - dtDOB.Year
-                            If New Date(dtDateScanned.Year, dtDOB.Month, dtDOB.Day) > dtDateScanned Then DOByear -= 1
+                            If dtDOB.AddYears(DOByear) > dtDateScanned Then DOByear -= 1
 
                             If DOByear >= 21 Then
                                 invalidScans.Add(row)
@@ -238,7 +239,8 @@ Module APP_Data
 
 
             Catch ex As Exception
-                ' Any error gives an empty table with no columns, and nothing is logged.
+                ' Any error gives an empty table with no columns; the log tells why.
+                WriteLog(" --- APP_Data.AgeVerificationHistory() " & ex.Message, POSLoggerSeverity.Error)
                 Return New DataTable
             End Try
 

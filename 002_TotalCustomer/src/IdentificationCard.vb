@@ -82,9 +82,9 @@ Public Class IdentificationCard
             If CardData.StartsWith("OVERRIDE::") Then Return ProcessOverride()
             If CardData.StartsWith("CANCEL::") Then Return ProcessCancel()
 
-            Try 'Debugging
+            Try 'Debugging only: the test file stands in for the scan while a debugger is attached.
                 Dim TestFile = "c:\testid.txt"
-                If My.Computer.FileSystem.FileExists(TestFile) Then
+                If Debugger.IsAttached AndAlso My.Computer.FileSystem.FileExists(TestFile) Then
                     Dim FileData As String = My.Computer.FileSystem.ReadAllText(TestFile)
                     If FileData <> String.Empty Then CardData = FileData
                 End If
@@ -169,7 +169,7 @@ Public Class IdentificationCard
                         _birthdate = CDate(DateString)
 
                         _calculatedage = Date.Today.Year - _birthdate.Year
-                        If New Date(Date.Today.Year, _birthdate.Month, _birthdate.Day) > Date.Today Then _calculatedage -= 1
+                        If _birthdate.AddYears(_calculatedage) > Date.Today Then _calculatedage -= 1
 
 
                         If CardData.Length = 17 Then
@@ -199,7 +199,7 @@ Public Class IdentificationCard
 
                         _cardnumber = Left(CardData, 9)
                         _calculatedage = Date.Today.Year - _birthdate.Year
-                        If New Date(Date.Today.Year, _birthdate.Month, _birthdate.Day) > Date.Today Then _calculatedage -= 1
+                        If _birthdate.AddYears(_calculatedage) > Date.Today Then _calculatedage -= 1
 
                         Return True
                     Else
@@ -290,11 +290,12 @@ Public Class IdentificationCard
             If IsDate(CardData.Split(CChar("|"))(1)) Then _expirationdate = CDate(CardData.Split(CChar("|"))(1))
             _cardnumber = CardData.Split(CChar("|"))(2)
             _Reason = CardData.Split(CChar("|"))(3)
+            If (ManualRequiresExpiration AndAlso _expirationdate = Nothing) OrElse (ManualRequiresIDNo AndAlso _cardnumber = String.Empty) Then Return False
             _AuthType = AuthType.ManualEntry
             _isprocessed = True
 
             _calculatedage = Date.Today.Year - _birthdate.Year
-            If New Date(Date.Today.Year, _birthdate.Month, _birthdate.Day) > Date.Today Then _calculatedage -= 1
+            If _birthdate.AddYears(_calculatedage) > Date.Today Then _calculatedage -= 1
 
             Return True
         Catch ex As Exception
@@ -321,7 +322,7 @@ Public Class IdentificationCard
                     If Trim(SubData.Substring(0, (StartIndex - 1))).Length > 30 Then
                         _lastname = Trim(SubData.Substring(0, (StartIndex - 1))).Substring(0, 30)
                         _firstname = Trim(SubData.Substring(0, (StartIndex - 1))).Substring(30)
-                        If _firstname.Length > 30 Then _firstname = _firstname.Substring(30, 30)
+                        If _firstname.Length > 30 Then _firstname = _firstname.Substring(0, 30)
                     Else
                         _lastname = Trim(SubData.Substring(0, (StartIndex - 1)))
                     End If
@@ -409,8 +410,8 @@ Public Class IdentificationCard
 
             _isprocessed = True
 
-            _calculatedage = Date.Today.Year - _birthdate.Year
-            If New Date(Date.Today.Year, _birthdate.Month, _birthdate.Day) > Date.Today Then _calculatedage -= 1
+            _calculatedage = If(_birthdate = Nothing, 0, Date.Today.Year - _birthdate.Year)
+            If _birthdate.AddYears(_calculatedage) > Date.Today Then _calculatedage -= 1
 
             SetCase()
 
@@ -460,7 +461,7 @@ Public Class IdentificationCard
             _isprocessed = True
 
             _calculatedage = Date.Today.Year - _birthdate.Year
-            If New Date(Date.Today.Year, _birthdate.Month, _birthdate.Day) > Date.Today Then _calculatedage -= 1
+            If _birthdate.AddYears(_calculatedage) > Date.Today Then _calculatedage -= 1
 
             SetCase()
 
@@ -512,7 +513,7 @@ Public Class IdentificationCard
             ElseIf FieldArray.Length > 1 Then
                 _state = Mid(FieldArray(0), 1, 2)
                 _city = Mid(FieldArray(0), 3)
-                _addr1 = FieldArray(2)
+                _addr1 = If(FieldArray.Length > 2, FieldArray(2), String.Empty)
 
                 If FieldArray(1).Contains("$") Then
                     If Mid(FieldArray(1), Len(FieldArray(1))) = "$" Then
@@ -624,7 +625,7 @@ Public Class IdentificationCard
 
             If _birthdate <> Nothing Then
                 _calculatedage = Date.Today.Year - _birthdate.Year
-                If New Date(Date.Today.Year, _birthdate.Month, _birthdate.Day) > Date.Today Then _calculatedage -= 1
+                If _birthdate.AddYears(_calculatedage) > Date.Today Then _calculatedage -= 1
             Else
                 _calculatedage = 0
             End If
@@ -895,8 +896,8 @@ Public Class IdentificationCard
             End If
 
             _isprocessed = True
-            _calculatedage = Date.Today.Year - _birthdate.Year
-            If New Date(Date.Today.Year, _birthdate.Month, _birthdate.Day) > Date.Today Then _calculatedage -= 1
+            _calculatedage = If(_birthdate = Nothing, 0, Date.Today.Year - _birthdate.Year)
+            If _birthdate.AddYears(_calculatedage) > Date.Today Then _calculatedage -= 1
 
             SetCase()
             Return True
@@ -1143,8 +1144,8 @@ Public Class IdentificationCard
             End If
 
             _isprocessed = True
-            _calculatedage = Date.Today.Year - _birthdate.Year
-            If New Date(Date.Today.Year, _birthdate.Month, _birthdate.Day) > Date.Today Then _calculatedage -= 1
+            _calculatedage = If(_birthdate = Nothing, 0, Date.Today.Year - _birthdate.Year)
+            If _birthdate.AddYears(_calculatedage) > Date.Today Then _calculatedage -= 1
 
             SetCase()
 
@@ -1283,8 +1284,8 @@ Public Class IdentificationCard
 
             _isprocessed = True
 
-            _calculatedage = Date.Today.Year - _birthdate.Year
-            If New Date(Date.Today.Year, _birthdate.Month, _birthdate.Day) > Date.Today Then _calculatedage -= 1
+            _calculatedage = If(_birthdate = Nothing, 0, Date.Today.Year - _birthdate.Year)
+            If _birthdate.AddYears(_calculatedage) > Date.Today Then _calculatedage -= 1
 
             SetCase()
 
@@ -1429,8 +1430,8 @@ Public Class IdentificationCard
 
             _isprocessed = True
 
-            _calculatedage = Date.Today.Year - _birthdate.Year
-            If New Date(Date.Today.Year, _birthdate.Month, _birthdate.Day) > Date.Today Then _calculatedage -= 1
+            _calculatedage = If(_birthdate = Nothing, 0, Date.Today.Year - _birthdate.Year)
+            If _birthdate.AddYears(_calculatedage) > Date.Today Then _calculatedage -= 1
 
             SetCase()
 
@@ -1566,8 +1567,8 @@ Public Class IdentificationCard
 
 
             _isprocessed = True
-            _calculatedage = Date.Today.Year - _birthdate.Year
-            If New Date(Date.Today.Year, _birthdate.Month, _birthdate.Day) > Date.Today Then _calculatedage -= 1
+            _calculatedage = If(_birthdate = Nothing, 0, Date.Today.Year - _birthdate.Year)
+            If _birthdate.AddYears(_calculatedage) > Date.Today Then _calculatedage -= 1
 
 
             SetCase()
@@ -1703,8 +1704,8 @@ Public Class IdentificationCard
             End If
 
             _isprocessed = True
-            _calculatedage = Date.Today.Year - _birthdate.Year
-            If New Date(Date.Today.Year, _birthdate.Month, _birthdate.Day) > Date.Today Then _calculatedage -= 1
+            _calculatedage = If(_birthdate = Nothing, 0, Date.Today.Year - _birthdate.Year)
+            If _birthdate.AddYears(_calculatedage) > Date.Today Then _calculatedage -= 1
 
 
             SetCase()
@@ -1836,8 +1837,8 @@ Public Class IdentificationCard
             End If
 
             _isprocessed = True
-            _calculatedage = Date.Today.Year - _birthdate.Year
-            If New Date(Date.Today.Year, _birthdate.Month, _birthdate.Day) > Date.Today Then _calculatedage -= 1
+            _calculatedage = If(_birthdate = Nothing, 0, Date.Today.Year - _birthdate.Year)
+            If _birthdate.AddYears(_calculatedage) > Date.Today Then _calculatedage -= 1
 
 
             SetCase()
@@ -2013,7 +2014,7 @@ Public Class IdentificationCard
                     Case 10
                         If Not IsNumeric(s) Then
                             If Char.IsDigit(s, 5) Then
-                                cvt = Mid(s, 5, 2) & "/" & Mid(s, 7, 2) & "/" & Mid(s, 1, 4)
+                                cvt = Mid(s, 6, 2) & "/" & Mid(s, 9, 2) & "/" & Mid(s, 1, 4)
                                 If IsDate(cvt) Then dt = CDate(cvt)
                             ElseIf Char.IsDigit(s, 3) Then
                                 cvt = Mid(s, 1, 2) & "/" & Mid(s, 4, 2) & "/" & Mid(s, 7, 4)

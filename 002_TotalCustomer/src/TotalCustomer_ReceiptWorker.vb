@@ -130,7 +130,7 @@ Public Class TotalCustomer_ReceiptWorker
             ' Guards are re-read from config at dispose time and must stay in step with the
             ' constructor's. Disposing a field that was never subscribed raises, and the Catch
             ' then skips every later Dispose in this block.
-            If ((APP_Globals.LicenceIsValid And APP_Globals.IsEnabled And APP_Globals.useAgeVerification And (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableAgeVerification") = "True")) Or APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableMembership") = "True") Then
+            If ((APP_Globals.LicenceIsValid And APP_Globals.IsEnabled And APP_Globals.useAgeVerification And (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableAgeVerification") = "True")) Or APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableMembership") = "True" Or APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnablePurchasingLimits") = "True") Then
                 _WhenItemAdded.Dispose()
             End If
             'Allow only one, otherwise it will create a new customer everytime.
@@ -138,7 +138,7 @@ Public Class TotalCustomer_ReceiptWorker
                 _WhenCustomerChanged.Dispose()
             End If
             'only allow one here.
-            If APP_Globals.LicenceIsValid And APP_Globals.IsEnabled And APP_Globals.useInstantCustomer And (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableInstantCustomer") = "True") Then
+            If APP_Globals.LicenceIsValid And APP_Globals.IsEnabled And APP_Globals.useInstantCustomer And (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableInstantCustomer") = "True") Or APP_Globals.useMembership And (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableMembership") = "True") Then
                 _WhenReceiptChanged.Dispose()
             End If
             If (APP_Globals.LicenceIsValid And APP_Globals.IsEnabled And APP_Globals.useAgeVerification And (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableAgeVerification") = "True")) Or (APP_Globals.useInstantCustomer And (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableInstantCustomer") = "True")) Or (APP_Globals.useMembership And (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableMembership") = "True")) Then
@@ -216,6 +216,7 @@ Public Class TotalCustomer_ReceiptWorker
                     SetRewardsOnCustomer(CustomerListID, False)
                 End If
             End If
+            _MembershipIsTentative = False
             ' Stored last, so if any step above throws, the old SID stays and the next event
             ' queries the same receipt again.
             _CurrentDocSID = posEntity.GetFieldValue(Of Long)("DocSID")
@@ -257,6 +258,9 @@ Public Class TotalCustomer_ReceiptWorker
                         ' extends the date or takes rewards back.
                         _ValidMembership = True
                         _MembershipIsTentative = True
+                    Else
+                        ' True tells the continuation that the customer declined.
+                        ReturnValue = True
                     End If
                 Else
                     _ValidMembership = True
@@ -511,8 +515,8 @@ Public Class TotalCustomer_ReceiptWorker
             If _MembershipIsTentative = True Then
                 If MembershipItemIsOnReceipt(CType(posEntity, IPOSDocumentItems)) = False Then
                     'Reset values here
-                    If APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableMembersPriceLevel") = "True" AndAlso APP_Config.cfgGet(APP_Globals.configFileFullPath, "MembershipPriceLevelName") <> posEntity.GetFieldString("PrcLvlFormOnly") Then
-                        posEntity.SetFieldString("PrcLvlFormOnly", APP_Config.cfgGet(APP_Globals.configFileFullPath, "MembershipPriceLevelName"))
+                    If APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableMembersPriceLevel") = "True" AndAlso APP_Config.cfgGet(APP_Globals.configFileFullPath, "MembershipPriceLevelName") = posEntity.GetFieldString("PrcLvlFormOnly") Then
+                        posEntity.SetFieldString("PrcLvlFormOnly", "Regular Price")
                     End If
                     If APP_Config.cfgGet(APP_Globals.configFileFullPath, "OnlyAllowMembersRewards") = "True" Then
 
@@ -702,9 +706,9 @@ Public Class TotalCustomer_ReceiptWorker
                             End If
                             If LimitNumberExceeded = True Then
                                 If PromptVariable = MsgBoxResult.No Then
-                                    ' With history already above the limit, the line is deleted
-                                    ' and the age check skipped.
-                                    If SalesTimeLimit > CDec(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")) Then
+                                    ' With history already at or above the limit, the line is
+                                    ' deleted and the age check skipped.
+                                    If SalesTimeLimit >= CDec(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")) Then
                                         DocItems.DeleteItem(DocItems.SelectedItem)
                                         g_ItemAgeNumber = 0
                                     ElseIf SalesTimeLimit + ReceiptCount > CDec(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")) Then
@@ -1126,8 +1130,8 @@ Public Class TotalCustomer_ReceiptWorker
             reqXML = New StringBuilder
             reqXML.Append("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""3.0""?>")
             reqXML.Append("<QBPOSXML><QBPOSXMLMsgsRq onError = ""stopOnError"">")
-            reqXML.AppendFormat("<ItemInventoryQueryRq><Desc1Filter><MatchStringCriterion>Equal</MatchStringCriterion><Desc1>{0}</Desc1></Desc1Filter></ItemInventoryQueryRq>", ItemName)
-            reqXML.Append("<IncludeRetElement>ListID</IncludeRetElement>")
+            reqXML.AppendFormat("<ItemInventoryQueryRq><Desc1Filter><MatchStringCriterion>Equal</MatchStringCriterion><Desc1>{0}</Desc1></Desc1Filter>", ItemName)
+            reqXML.Append("<IncludeRetElement>ListID</IncludeRetElement></ItemInventoryQueryRq>")
             reqXML.Append("</QBPOSXMLMsgsRq></QBPOSXML>")
             Dim qBPOSResponse As String = String.Empty
             Try
@@ -1183,8 +1187,8 @@ Public Class TotalCustomer_ReceiptWorker
                         reqXML.AppendFormat("<ItemType>{0}</ItemType>", ItemType)
                     End If
                     reqXML.Append("</ItemInventoryAdd>")
-                    reqXML.Append("</ItemInventoryAddRq>")
                     reqXML.Append("<IncludeRetElement>ListID</IncludeRetElement>")
+                    reqXML.Append("</ItemInventoryAddRq>")
 
                     reqXML.Append("</QBPOSXMLMsgsRq></QBPOSXML>")
                     ' Not wrapped in Try like the query above, so a failure here reaches the
@@ -1586,6 +1590,8 @@ Public Class TotalCustomer_ReceiptWorker
                             ' per scan.
                             AlreadyGotID = True
                         End If
+                        ' A prompt shown again is a new form, so this one is released first.
+                        If Not IDWasFound Then APP_Globals.AgeVerificationPrompt.Dispose()
                     End While
 
                     ' A cancelled entry is not recorded.

@@ -81,7 +81,12 @@ Partial Friend Class frmAgeVerificationOptions
                 SetDeptFields()
 
                 SetComparator()
-                cbComparator.SelectedItem = cfgGet(configFileFullPath, "AgeDeptComparator")
+                ' With no saved comparator, the first entry ("Starts With") is used.
+                If cfgGet(configFileFullPath, "AgeDeptComparator").Equals(String.Empty) Then
+                    cbComparator.SelectedIndex = 0
+                Else
+                    cbComparator.SelectedItem = cfgGet(configFileFullPath, "AgeDeptComparator")
+                End If
                 txtString.Text = cfgGet(configFileFullPath, "AgeDeptString")
                 txtString.Location = rtLoc
                 lblHow.Text = "Age Restricted Depts are designated how:"
@@ -191,11 +196,11 @@ Partial Friend Class frmAgeVerificationOptions
                     rbAllItems.Checked = True
             End Select
 
-            ' CBool reads the "True"/"False" strings written by SaveSettings. An empty value
-            ' throws, and the remaining options stay at their designer defaults.
-            cbManualRequiresExpiration.Checked = CBool(cfgGet(configFileFullPath, "ManualAgeRequiresExpiration"))
-            cbManualRequiresIDNumber.Checked = CBool(cfgGet(configFileFullPath, "ManualAgeRequiresIDNo"))
-            chkPasswordProtectManual.Checked = CBool(cfgGet(configFileFullPath, "PasswordProtectManual"))
+            ' Compared with the "True" written by SaveSettings, so an empty value reads as
+            ' unchecked and the remaining options still load.
+            cbManualRequiresExpiration.Checked = (cfgGet(configFileFullPath, "ManualAgeRequiresExpiration") = "True")
+            cbManualRequiresIDNumber.Checked = (cfgGet(configFileFullPath, "ManualAgeRequiresIDNo") = "True")
+            chkPasswordProtectManual.Checked = (cfgGet(configFileFullPath, "PasswordProtectManual") = "True")
 
             ' The password can be changed only while protection is on. The same rule is kept in
             ' chkPasswordProtectManual_Click.
@@ -279,7 +284,7 @@ Partial Friend Class frmAgeVerificationOptions
                 cfgSet(configFileFullPath, "AgeRestrictionDesignation", "All Items")
                 cfgSet(configFileFullPath, "GlobalAge", txtString.Text)
             End If
-            ' CStr of a Boolean gives "True"/"False", which LoadSettings reads back with CBool.
+            ' CStr of a Boolean gives "True"/"False", which LoadSettings compares with "True".
             cfgSet(configFileFullPath, "ManualAgeRequiresExpiration", CStr(cbManualRequiresExpiration.Checked))
             cfgSet(configFileFullPath, "ManualAgeRequiresIDNo", CStr(cbManualRequiresIDNumber.Checked))
             cfgSet(configFileFullPath, "PasswordProtectManual", CStr(chkPasswordProtectManual.Checked))
@@ -305,7 +310,10 @@ Partial Friend Class frmAgeVerificationOptions
             vform.Text = "Age Verification Report"
             vform.Size = New Size(900, 700)
             vform.ShowDialog()
+            vform.Dispose()
+            rpt.Dispose()
         Catch ex As Exception
+            WriteLog("TotalCustomer.frmAgeVerificationOptions.cmdAgeVerificationShow_Click() " & ex.Message, POSLoggerSeverity.Error)
         End Try
     End Sub
 
@@ -350,6 +358,7 @@ Partial Friend Class frmAgeVerificationOptions
                     chkPasswordProtectManual.Checked = True
                 End If
             End If
+            frmPass.Dispose()
         Catch ex As Exception
 
         End Try
@@ -368,7 +377,10 @@ Partial Friend Class frmAgeVerificationOptions
             vform.Text = "Rejected Sales Report"
             vform.Size = New Size(900, 700)
             vform.ShowDialog()
+            vform.Dispose()
+            rpt.Dispose()
         Catch ex As Exception
+            WriteLog("TotalCustomer.frmAgeVerificationOptions.cmdRejectionsReport_Click() " & ex.Message, POSLoggerSeverity.Error)
         End Try
     End Sub
 End Class

@@ -93,7 +93,7 @@ Public Class frmEditCustomer
                         End If
                 End Select
                 ' The counter advances for every field, including those past the seventh. Those
-                ' fall through the Select without a slot, so they are neither shown nor saved.
+                ' fall through the Select without a slot, so they are not shown; Save keeps them.
                 _Count = _Count + 1
             Next
         Catch ex As Exception
@@ -106,8 +106,9 @@ Public Class frmEditCustomer
             ' Output is set before anything else. If a later step throws, it stays set, the error
             ' is only logged, and the form stays open.
             Me.Output = Me.Customer
-            ' The collection is rebuilt from the visible slots only, in slot order. Any field past
-            ' the seventh was never given a slot in Load, so it is dropped from Output here.
+            ' The collection is rebuilt from the visible slots, in slot order. Any field past the
+            ' seventh was never given a slot in Load, so it is carried over as stored.
+            Dim _Stored As Collection = Me.Output.CustomFields
             Me.Output.CustomFields = New Collection
             ' Label visibility is the only marker of a filled slot, and only Load sets it. Slots
             ' left hidden add nothing, so an empty custom field list saves as an empty collection.
@@ -132,6 +133,9 @@ Public Class frmEditCustomer
             If Me.lblUDF7.Visible = True Then
                 Me.Output.CustomFields.Add(New Ability.Objects.obj_CustomFields(Me.lblUDF7.Text, Me.txtUDF7.Text))
             End If
+            For _Count As Integer = 8 To _Stored.Count
+                Me.Output.CustomFields.Add(_Stored(_Count))
+            Next
             Me.Output.FirstName = Me.txtFirstName.Text
             Me.Output.LastName = Me.txtLastName.Text
             Me.Output.BillingStreet = Me.txtAddress.Text

@@ -115,8 +115,8 @@ Friend Class frmGeneralOptions
             hWnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, 4, 0, "", "")
 
             ' txtDatafile holds the full file path, so the dialog opens in its parent folder when
-            ' that folder exists.
-            If My.Computer.FileSystem.DirectoryExists(My.Computer.FileSystem.GetParentPath(txtDatafile.Text)) Then
+            ' there is one and that folder exists.
+            If txtDatafile.Text <> String.Empty AndAlso My.Computer.FileSystem.DirectoryExists(My.Computer.FileSystem.GetParentPath(txtDatafile.Text)) Then
                 fbd.SelectedPath = My.Computer.FileSystem.GetParentPath(txtDatafile.Text)
             Else
                 fbd.SelectedPath = Environment.GetFolderPath(Environment.SpecialFolder.MyComputer)
@@ -164,14 +164,13 @@ Friend Class frmGeneralOptions
 
     Private Sub LoadSettings()
         Try
-            ' Each value comes back from cfgGet and is converted implicitly. If one conversion
-            ' throws, the settings after it keep their designer defaults, because the catch below
-            ' ends the whole load.
-            ckEnableAgeVerification.Checked = APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableAgeVerification")
-            ckEnableInstantCustomer.Checked = APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableInstantCustomer")
-            ckEnableMembership.Checked = APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableMembership")
-            ckEnablePurchasingLimits.Checked = APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnablePurchasingLimits")
-            ckEnableAutoZip.Checked = APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableAutoZip")
+            ' Each flag is compared with the "True" that SaveSettings writes, so a blank or unknown
+            ' value reads as unchecked and the settings after it still load.
+            ckEnableAgeVerification.Checked = (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableAgeVerification") = "True")
+            ckEnableInstantCustomer.Checked = (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableInstantCustomer") = "True")
+            ckEnableMembership.Checked = (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableMembership") = "True")
+            ckEnablePurchasingLimits.Checked = (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnablePurchasingLimits") = "True")
+            ckEnableAutoZip.Checked = (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableAutoZip") = "True")
             txtDatafile.Text = APP_Config.cfgGet(APP_Globals.configFileFullPath, "TCDatafile")
             ' The stored text must equal one of the three list entries exactly, or that entry will
             ' not be selected.
@@ -204,6 +203,7 @@ Friend Class frmGeneralOptions
         Try
             Dim frm As New frmScannerDebug
             frm.ShowDialog()
+            frm.Dispose()
         Catch ex As System.Exception
 
         End Try

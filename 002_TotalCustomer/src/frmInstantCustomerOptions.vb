@@ -34,7 +34,7 @@ Friend Class frmInstantCustomerOptions
         Try
             ' Nothing in this form enables the button again after this.
             btnRestoreMessages.Enabled = False
-            ' CStr(False) writes "False", which CBool reads back in LoadSettings.
+            ' CStr(False) writes "False", which LoadSettings reads back as not "True".
             cfgSet(configFileFullPath, "HideCustomerEditMessage", CStr(False))
             cfgSet(configFileFullPath, "HideVendorEditMessage", CStr(False))
             MsgBox("All Instant Customer messages have been restored and will begin to display again.", _
@@ -48,19 +48,19 @@ Friend Class frmInstantCustomerOptions
             ' Assigning these controls raises DataChanged, so SaveState also runs during loading.
             cbSearchList.SelectedItem = cfgGet(configFileFullPath, "DefaultSearchList")
 
-            ' Range is 0 to 10, so an out-of-range or non-numeric stored value throws, and the
-            ' catch then skips every setting loaded below.
-            nSearchDepth.Value = CInt(cfgGet(configFileFullPath, "SearchDepth"))
+            ' Range is 0 to 10, so an out-of-range or non-numeric stored value is shown at the
+            ' nearest end of it, and the settings below still load.
+            nSearchDepth.Value = Math.Min(Math.Max(Val(cfgGet(configFileFullPath, "SearchDepth")), nSearchDepth.Minimum), nSearchDepth.Maximum)
 
 
             cbPersonalData.SelectedItem = cfgGet(configFileFullPath, "PersonalData")
 
-            chkAppendMiddleNameToFirst.Checked = CBool(cfgGet(configFileFullPath, "AppendMiddleNameToFirst"))
-            chkSearchForDriversLicNumber.Checked = CBool(cfgGet(configFileFullPath, "SearchForDriversLicNumber"))
+            chkAppendMiddleNameToFirst.Checked = (cfgGet(configFileFullPath, "AppendMiddleNameToFirst") = "True")
+            chkSearchForDriversLicNumber.Checked = (cfgGet(configFileFullPath, "SearchForDriversLicNumber") = "True")
 
             ' The restore group is enabled only while at least one message is hidden.
-            If CBool(cfgGet(configFileFullPath, "HideCustomerEditMessage")) OrElse _
-                CBool(cfgGet(configFileFullPath, "HideVendorEditMessage")) Then
+            If cfgGet(configFileFullPath, "HideCustomerEditMessage") = "True" OrElse _
+                cfgGet(configFileFullPath, "HideVendorEditMessage") = "True" Then
                 GroupBox4.Enabled = True
             Else
                 GroupBox4.Enabled = False

@@ -34,15 +34,15 @@ Class frmMembershipOptions
     End Sub
 
     Private Sub LoadSettings()
-        ' One Try covers every key, so a failing read stops the rest. For example, CBool on a
-        ' blank or non-boolean value throws, and the later controls keep their designer defaults.
+        ' One Try covers every key, so no read here may throw: flags are compared with the "True"
+        ' that SaveSettings writes, and a blank or unknown flag reads as False.
         Try
             txtMembershipExpDateFieldName.Text = APP_Config.cfgGet(APP_Globals.configFileFullPath, "MembershipExpDateFieldName")
             ' Three radio options are stored as two flags. WarnOnly False means remove the
             ' customer, and BlockItemAdds is then ignored. WarnOnly True with BlockItemAdds True
             ' means block item adds. WarnOnly True with BlockItemAdds False means warn only.
-            If CBool(APP_Config.cfgGet(APP_Globals.configFileFullPath, "MembershipWarnOnly")) Then
-                If CBool(APP_Config.cfgGet(APP_Globals.configFileFullPath, "MembershipBlockItemAdds")) Then
+            If APP_Config.cfgGet(APP_Globals.configFileFullPath, "MembershipWarnOnly") = "True" Then
+                If APP_Config.cfgGet(APP_Globals.configFileFullPath, "MembershipBlockItemAdds") = "True" Then
                     opBlockItemsAdds.Checked = True
                 Else
                     optWarnOnly.Checked = True
@@ -50,21 +50,20 @@ Class frmMembershipOptions
             Else
                 optEnforceDate.Checked = True
             End If
-            chkValidateCustomerID.Checked = CBool(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PromptReplaceInvalidCustomerID"))
+            chkValidateCustomerID.Checked = (APP_Config.cfgGet(APP_Globals.configFileFullPath, "PromptReplaceInvalidCustomerID") = "True")
             txtValidCustomerIDMinLength.Text = APP_Config.cfgGet(APP_Globals.configFileFullPath, "ValidCustomerIDMinLength")
             txtValidCustomerIDMaxLength.Text = APP_Config.cfgGet(APP_Globals.configFileFullPath, "ValidCustomerIDMaxLength")
-            chkOnlyAllowMembersRewards.Checked = CBool(APP_Config.cfgGet(APP_Globals.configFileFullPath, "OnlyAllowMembersRewards"))
-            chkPromptForRenewal.Checked = CBool(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PromptForRenewal"))
+            chkOnlyAllowMembersRewards.Checked = (APP_Config.cfgGet(APP_Globals.configFileFullPath, "OnlyAllowMembersRewards") = "True")
+            chkPromptForRenewal.Checked = (APP_Config.cfgGet(APP_Globals.configFileFullPath, "PromptForRenewal") = "True")
             txtNewMemberItemName.Text = APP_Config.cfgGet(APP_Globals.configFileFullPath, "NewMemberItemName")
             txtRenewalItemName.Text = APP_Config.cfgGet(APP_Globals.configFileFullPath, "RenewalItemName")
-            chkEnableCustomerFacingDisplayFeatures.Checked = CBool(APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableCustomerDisplayIntegration"))
+            chkEnableCustomerFacingDisplayFeatures.Checked = (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableCustomerDisplayIntegration") = "True")
             txtNewMemberPrompt.Text = APP_Config.cfgGet(APP_Globals.configFileFullPath, "NewMemberPrompt")
             txtRenewalMemberPrompt.Text = APP_Config.cfgGet(APP_Globals.configFileFullPath, "RenewalMemberPrompt")
             ' DialogTimeout is stored in milliseconds and shown in seconds, so 15000 becomes 15. A
-            ' value outside the control's range throws, and the two price-level settings after it
-            ' are not loaded.
-            nudDialogTimeout.Value = CInt(APP_Config.cfgGet(APP_Globals.configFileFullPath, "DialogTimeout")) / 1000
-            chkEnableMembersPriceLevel.Checked = CBool(APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableMembersPriceLevel"))
+            ' value outside the control's range is shown at the nearest end of it.
+            nudDialogTimeout.Value = Math.Min(Math.Max(Val(APP_Config.cfgGet(APP_Globals.configFileFullPath, "DialogTimeout")) / 1000, nudDialogTimeout.Minimum), nudDialogTimeout.Maximum)
+            chkEnableMembersPriceLevel.Checked = (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableMembersPriceLevel") = "True")
             txtMembershipPriceLevelName.Text = APP_Config.cfgGet(APP_Globals.configFileFullPath, "MembershipPriceLevelName")
         Catch ex As Exception
             APP_Common.WriteLog("TotalCustomer.frmMembershipOptions.LoadSettings() " & ex.Message, APP_Common.POSLoggerSeverity.Error)

@@ -76,20 +76,20 @@ Public Class frmPurchasingLimits
             cbComparator.SelectedItem = APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsItemComparator")
             txtString.Text = APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsItemString")
 
-            ' The stored text is converted to Boolean implicitly; text that does not convert
-            ' throws and stops the rest of the load.
-            chkEnableLimitNumber.Checked = APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableLimitNumber")
-            ' The control keeps its default range of 0 to 100, so a stored number outside it
-            ' throws, and the remaining settings are not loaded.
-            cbLimitNumber.Value = APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")
+            ' Flags are compared with the "True" that SaveSettings writes, so a blank or unknown
+            ' value reads as unchecked and the rest of the load goes on.
+            chkEnableLimitNumber.Checked = (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableLimitNumber") = "True")
+            ' The control keeps its default range of 0 to 100, so a stored number outside it is
+            ' shown at the nearest end of it.
+            cbLimitNumber.Value = Math.Min(Math.Max(Val(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")), cbLimitNumber.Minimum), cbLimitNumber.Maximum)
             If APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsTimeLength").Equals(String.Empty) Then
                 cbLimitTimeFrame.SelectedIndex = 0
             Else
                 cbLimitTimeFrame.SelectedItem = APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsTimeLength")
             End If
 
-            chkLimitToOnlyMembers.Checked = APP_Config.cfgGet(APP_Globals.configFileFullPath, "LimitToOnlyMembers")
-            chkAllowOverrideLimitedPurchasing.Checked = APP_Config.cfgGet(APP_Globals.configFileFullPath, "AllowOverrideLimitedPurchasing")
+            chkLimitToOnlyMembers.Checked = (APP_Config.cfgGet(APP_Globals.configFileFullPath, "LimitToOnlyMembers") = "True")
+            chkAllowOverrideLimitedPurchasing.Checked = (APP_Config.cfgGet(APP_Globals.configFileFullPath, "AllowOverrideLimitedPurchasing") = "True")
         Catch ex As Exception
             WriteLog("TotalCustomer.frmPurchasingLimits.LoadSettings() " & ex.Message, POSLoggerSeverity.Error)
         End Try
@@ -103,15 +103,14 @@ Public Class frmPurchasingLimits
                 ' On load, any value other than "By Item" means all age-restricted items.
                 APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsDesignation", "Age Limited Items")
             End If
-            ' With no selection, SelectedItem is Nothing and this throws, so this key and every
-            ' later one are left unsaved.
-            APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsItemField", cbField.SelectedItem.ToString)
-            APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsItemComparator", cbComparator.SelectedItem.ToString)
+            ' With no selection, SelectedItem is Nothing and the key is saved empty.
+            APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsItemField", CStr(cbField.SelectedItem))
+            APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsItemComparator", CStr(cbComparator.SelectedItem))
             APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsItemString", txtString.Text.ToString)
 
             APP_Config.cfgSet(APP_Globals.configFileFullPath, "EnableLimitNumber", chkEnableLimitNumber.Checked)
             APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber", cbLimitNumber.Value.ToString)
-            APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsTimeLength", cbLimitTimeFrame.SelectedItem.ToString)
+            APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsTimeLength", CStr(cbLimitTimeFrame.SelectedItem))
 
             APP_Config.cfgSet(APP_Globals.configFileFullPath, "LimitToOnlyMembers", chkLimitToOnlyMembers.Checked)
             APP_Config.cfgSet(APP_Globals.configFileFullPath, "AllowOverrideLimitedPurchasing", chkAllowOverrideLimitedPurchasing.Checked)

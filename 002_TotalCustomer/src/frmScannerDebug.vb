@@ -1,5 +1,6 @@
 Public Class frmScannerDebug
     Private keycount As Integer = 0
+    Private heldkeys As New HashSet(Of Keys)
     Private Sub cmdClear_Click(sender As Object, e As EventArgs) Handles cmdClear.Click
         txtScanValue.Text = ""
         txtScanKeyCodes.Text = ""
@@ -7,9 +8,10 @@ Public Class frmScannerDebug
 
     ''' <summary>
     ''' keycount is the number of keys held down. Keys pressed together are joined, for example
-    ''' "16/ShiftKey + 65/A".
+    ''' "16/ShiftKey + 65/A". The repeats of a key held down are not counted again.
     ''' </summary>
     Private Sub txtScanValue_KeyDown(sender As Object, e As KeyEventArgs) Handles txtScanValue.KeyDown
+        If Not heldkeys.Add(e.KeyCode) Then Exit Sub
         keycount += 1
         If keycount > 1 Then
             txtScanKeyCodes.Text += " + "
@@ -21,9 +23,10 @@ Public Class frmScannerDebug
 
     ''' <summary>
     ''' A line break is added only when every held key is released, so each chord goes on its own
-    ''' line.
+    ''' line. A key pressed before the box had focus was not counted, so neither is its release.
     ''' </summary>
     Private Sub txtScanValue_KeyUp(sender As Object, e As KeyEventArgs) Handles txtScanValue.KeyUp
+        If Not heldkeys.Remove(e.KeyCode) Then Exit Sub
         keycount -= 1
         If keycount = 0 Then
             txtScanKeyCodes.Text += vbCrLf

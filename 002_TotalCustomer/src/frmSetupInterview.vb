@@ -24,7 +24,10 @@ Friend Class frmSetupInterview
 	Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
 		Dim linearBrush As New Drawing2D.LinearGradientBrush(New Point(0, lblHeader.Height), New Point(0, Me.Height), Color.Gray, Color.LightGray)
 		e.Graphics.FillRectangle(linearBrush, Me.ClientRectangle)
-		e.Graphics.DrawRectangle(New Pen(Color.LightGray, 2), New Rectangle(Me.ClientRectangle.Location.X + 1, Me.ClientRectangle.Location.Y, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 1))
+		Using borderPen As New Pen(Color.LightGray, 2)
+			e.Graphics.DrawRectangle(borderPen, New Rectangle(Me.ClientRectangle.Location.X + 1, Me.ClientRectangle.Location.Y, Me.ClientRectangle.Width - 2, Me.ClientRectangle.Height - 1))
+		End Using
+		linearBrush.Dispose()
 		linearBrush = Nothing
 	End Sub
 
@@ -52,7 +55,7 @@ Friend Class frmSetupInterview
             'Get the version number of this assembly.
             APP_Common.myAsmVersion = System.Reflection.Assembly.GetExecutingAssembly.GetName.Version
         End If
-        Return String.Format("{0}.{1}.{2}.{3}", APP_Common.myAsmVersion.Major.ToString, APP_Common.myAsmVersion.Minor.ToString, APP_Common.myAsmVersion.Build, APP_Common.myAsmVersion.MinorRevision.ToString)
+        Return String.Format("{0}.{1}.{2}.{3}", APP_Common.myAsmVersion.Major.ToString, APP_Common.myAsmVersion.Minor.ToString, APP_Common.myAsmVersion.Build, APP_Common.myAsmVersion.Revision.ToString)
     End Function
 
 #End Region
@@ -112,10 +115,10 @@ Friend Class frmSetupInterview
                     If btnMembershipOptions.Enabled Then btnMembershipOptions_Click(sender, e) Else If btnInstantCustomerOptions.Enabled Then btnInstantCustomerOptions_Click(sender, e) Else If btnAgeVerificationOptions.Enabled Then btnAgeVerificationOptions_Click(sender, e) Else btnGeneralOptions_Click(sender, e)
                 Case 6
                     ' Index 6 is Purchasing Limits, so Back goes to Licensing; index 7 is
-                    ' Complete, so Back goes to Purchasing Limits.
+                    ' Complete, so Back goes to Purchasing Limits, or Licensing when it is disabled.
                     btnLicensing_Click(sender, e)
                 Case 7
-                    btnPurchasingLimits_Click(sender, e)
+                    If btnPurchasingLimits.Enabled Then btnPurchasingLimits_Click(sender, e) Else btnLicensing_Click(sender, e)
             End Select
         Catch ex As Exception
             APP_Common.WriteLog("TotalCustomer.frmSetupInterview.btnBack_Click() " & ex.Message, APP_Common.POSLoggerSeverity.Error)
@@ -138,8 +141,9 @@ Friend Class frmSetupInterview
                 Case 4
 					btnLicensing_Click(sender, e)
                 Case 5
-                    ' Index 5 is Licensing; Next goes to Purchasing Limits.
-                    btnPurchasingLimits_Click(sender, e)
+                    ' Index 5 is Licensing; Next goes to Purchasing Limits, or Complete when it is
+                    ' disabled.
+                    If btnPurchasingLimits.Enabled Then btnPurchasingLimits_Click(sender, e) Else btnComplete_Click(sender, e)
                 Case 6
                     btnComplete_Click(sender, e)
             End Select
@@ -155,8 +159,8 @@ Friend Class frmSetupInterview
                 If MsgBox("You have selected to change the location of your datafile." & vbCrLf & vbCrLf & "Select 'Yes' to move the existing datafile to the new location or select 'No' to create a new datafile.", MsgBoxStyle.YesNo, "Change Datafile Location") = MsgBoxResult.Yes Then
                     ' Copy runs before delete, so an exception from the copy leaves the old file
                     ' in place. CopyFile without the overwrite flag throws if the target already
-                    ' exists. The exception lands in the Catch, so no settings are saved and the
-                    ' form stays open.
+                    ' exists. The exception lands in the Catch, so no settings are saved, the
+                    ' user is told and the form stays open.
                     My.Computer.FileSystem.CopyFile(cfgGet(configFileFullPath, "TCDatafile"), GeneralOptions.txtDatafile.Text)
                     My.Computer.FileSystem.DeleteFile(cfgGet(configFileFullPath, "TCDatafile"))
                 End If
@@ -174,6 +178,7 @@ Friend Class frmSetupInterview
             Me.Dispose()
         Catch ex As Exception
             APP_Common.WriteLog("TotalCustomer.frmSetupInterview.btnSave_Click() " & ex.Message, APP_Common.POSLoggerSeverity.Error)
+            MsgBox("The settings were not saved. " & ex.Message, MsgBoxStyle.Exclamation, "Save Settings")
         End Try
 	End Sub
 
@@ -586,16 +591,17 @@ Friend Class frmSetupInterview
             End If
             ' txtString holds a different config key depending on the selected radio button:
             ' AgeItemString for By Item, AgeDeptString for By Dept, and GlobalAge for All Items.
+            ' A list with no selection compares as "".
             If APP_Globals.AgeVerificationOptions IsNot Nothing Then
                 If AgeVerificationOptions.rbByItem.Checked Then
-                    If Not cfgGet(configFileFullPath, "AgeRestrictionDesignation").Equals(String.Concat(String.Empty, "By Item")) OrElse Not AgeVerificationOptions.cbField.SelectedItem.Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "AgeItemField"))) OrElse Not AgeVerificationOptions.cbComparator.SelectedItem.Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "AgeItemComparator"))) OrElse Not AgeVerificationOptions.txtString.Text.Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "AgeItemString"))) Then
+                    If Not cfgGet(configFileFullPath, "AgeRestrictionDesignation").Equals(String.Concat(String.Empty, "By Item")) OrElse Not String.Concat(String.Empty, AgeVerificationOptions.cbField.SelectedItem).Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "AgeItemField"))) OrElse Not String.Concat(String.Empty, AgeVerificationOptions.cbComparator.SelectedItem).Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "AgeItemComparator"))) OrElse Not AgeVerificationOptions.txtString.Text.Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "AgeItemString"))) Then
                         UnsavedChanges = True
                         Exit Sub
                     End If
                 ElseIf AgeVerificationOptions.rbByDept.Checked Then
                     ' By Dept has no field choice, so only the designation, comparator and string
                     ' are compared.
-                    If Not cfgGet(configFileFullPath, "AgeRestrictionDesignation").Equals(String.Concat(String.Empty, "By Dept")) OrElse Not AgeVerificationOptions.cbComparator.SelectedItem.Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "AgeDeptComparator"))) OrElse Not AgeVerificationOptions.txtString.Text.Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "AgeDeptString"))) Then
+                    If Not cfgGet(configFileFullPath, "AgeRestrictionDesignation").Equals(String.Concat(String.Empty, "By Dept")) OrElse Not String.Concat(String.Empty, AgeVerificationOptions.cbComparator.SelectedItem).Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "AgeDeptComparator"))) OrElse Not AgeVerificationOptions.txtString.Text.Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "AgeDeptString"))) Then
                         UnsavedChanges = True
                         Exit Sub
                     End If

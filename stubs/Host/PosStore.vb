@@ -64,9 +64,14 @@ Public Class PosStore
         Return number
     End Function
 
-    ''' <summary>Answers each request of a QBPOSXML message.</summary>
+    ''' <summary>
+    ''' Answers each request of a QBPOSXML message. A message that holds anything but requests does
+    ''' not fit the point of sale's schema and is refused with an exception, as the real one does.
+    ''' </summary>
     Public Function Process(ByVal request As String) As String
         Dim requests As XElement = XDocument.Parse(request).Root.Element("QBPOSXMLMsgsRq")
+        Dim stray As XElement = requests.Elements().FirstOrDefault(Function(e) Not e.Name.LocalName.EndsWith("Rq"))
+        If stray IsNot Nothing Then Throw New Xml.XmlException(stray.Name.LocalName & " is not a request; the message does not fit the schema.")
         Dim answers As New XElement("QBPOSXMLMsgsRs")
         For Each rq As XElement In requests.Elements().Where(Function(e) e.Name.LocalName.EndsWith("Rq"))
             answers.Add(Answer(rq))

@@ -26,4 +26,24 @@ Public Class CustomerTests
         Assert.Equal("BLU", eyes.FieldValue)
     End Sub
 
+    <Fact>
+    Public Sub EditKeepsFieldsPastTheSeventhAndARefusedChangeIsNoSuccess()
+        ResetSettings("PersonalData", "Always Save")
+        Dim customer As New obj_Customer("3001")
+        For i As Integer = 1 To 8
+            customer.CustomFields.Add(New obj_CustomFields("Field" & i, "Value" & i))
+        Next
+        Using edit As New frmEditCustomer(customer)
+            edit.Show()
+            edit.txtUDF7.Text = "Changed"
+            edit.cmdSave.PerformClick()
+            Assert.Equal(8, edit.Output.CustomFields.Count)
+            Assert.Equal("Changed", CType(edit.Output.CustomFields(7), obj_CustomFields).FieldValue)
+            Assert.Equal("Value8", CType(edit.Output.CustomFields(8), obj_CustomFields).FieldValue)
+        End Using
+
+        ' The point of sale refuses to change a customer it does not have.
+        Assert.False(APP_CommonQBPOSCalls.UpdateCutomerRecordFromCardScan(New QuietService, New obj_Customer("3999")))
+    End Sub
+
 End Class

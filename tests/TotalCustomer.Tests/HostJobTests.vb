@@ -79,6 +79,7 @@ Public Class HostJobTests
         Dim sold = Function(qty As Integer) {New XElement("SalesReceiptItemRet", New XElement("ListID", ColdMedicine), New XElement("Qty", qty))}
         service.Store.SaveSale(6001, 3003, Date.Today, sold(2))
         service.Store.SaveSale(6002, 3002, Date.Today, sold(4))
+        service.Store.SaveSale(6003, 3001, Date.Today, sold(3))
         HostBehindLicence(service)
 
         Dim receipt As Receipt = NewReceipt(service)
@@ -92,6 +93,13 @@ Public Class HostJobTests
         other.AddItem(ColdMedicine, 1)
         Assert.Empty(other.Items)
         Assert.Equal(2, service.Messages.Count)
+
+        ' History exactly at the limit leaves no room for one more.
+        Dim atLimit As Receipt = NewReceipt(service, 7003)
+        atLimit.SetFieldValue(Of Long)("BillToLookup", 3001)
+        atLimit.AddItem(ColdMedicine, 1)
+        Assert.Empty(atLimit.Items)
+        Assert.Equal(3, service.Messages.Count)
     End Sub
 
     <Fact>
@@ -107,6 +115,9 @@ Public Class HostJobTests
         Assert.True(WaitFor(Function() receipt.GetFieldString("PrcLvlFormOnly") = "Custom price"))
         Assert.Equal("Membership Renewal", Assert.Single(receipt.Items).GetFieldString("Desc1"))
         Assert.True(WaitFor(Function() CStr(service.Store.Customer(3001).Element("IsRewardsMember")) = "true"))
+        ' Taking the offered renewal off again takes the member price off too.
+        receipt.DeleteItem(receipt.Items.Single())
+        Assert.Equal("Regular Price", receipt.GetFieldString("PrcLvlFormOnly"))
 
         ResetSettings("EnableMembership", "True", "MembershipBlockItemAdds", "True", "PromptForRenewal", "False")
         Dim blocked As New QuietService
@@ -129,6 +140,7 @@ Public Class HostJobTests
         receipt.SetFieldValue(Of Long)("BillToLookup", 3001)
         AnswerAgePromptManually(Date.Today.AddYears(-30))
         receipt.AddItem(Lager)
+        Assert.Single(service.Store.Items, Function(i) CStr(i.Element("Desc1")) = "Membership Renewal")
         receipt.AddItem(ItemNamed(service.Store, "Membership Renewal"))
         Assert.Equal("0", APP_Data.clsData.AgeVerificationHistory(dataFile, Date.Today, Date.Today, False).Rows(0)("SalesReceiptNumber"))
 
@@ -137,6 +149,30 @@ Public Class HostJobTests
 
         Assert.Equal(DateAdd(DateInterval.Month, 12, Date.Today).ToShortDateString, service.Store.CustomField(3001, "MembershipExp"))
         Assert.Equal(number.ToString, APP_Data.clsData.AgeVerificationHistory(dataFile, Date.Today, Date.Today, False).Rows(0)("SalesReceiptNumber"))
+    End Sub
+
+    <Fact>
+    Public Sub AMembershipSoldOnOneReceiptLeavesTheRewardsOfTheNextOnesAlone()
+        ResetSettings("EnableMembership", "True", "OnlyAllowMembersRewards", "True")
+        Dim service As New QuietService
+        HostBehindLicence(service)
+        Dim first As Receipt = NewReceipt(service)
+        LetCustomerCheckFinish()
+        AnswerMessageBoxOnAnyThread("Contoso Total Customer", System.Windows.Forms.DialogResult.Yes)
+        first.SetFieldValue(Of Long)("BillToLookup", 3001)
+        Assert.True(WaitFor(Function() first.GetFieldString("PrcLvlFormOnly") = "Custom price"))
+        first.Save()
+
+        Dim second As Receipt = NewReceipt(service, 7002)
+        LetCustomerCheckFinish()
+        second.SetFieldValue(Of Long)("BillToLookup", 3001)
+        Assert.True(WaitFor(Function() second.GetFieldString("PrcLvlFormOnly") = "Custom price"))
+        second.AddItem(Milk)
+        second.Save()
+        NewReceipt(service, 7003)
+
+        Assert.Equal("true", CStr(service.Store.Customer(3001).Element("IsRewardsMember")))
+        Assert.Equal("Custom price", second.GetFieldString("PrcLvlFormOnly"))
     End Sub
 
 End Class

@@ -7,10 +7,27 @@ Public Class IdentificationCardTests
         ResetSettings()
     End Sub
 
+    Private Shared Sub InShell(ByVal command As String)
+        Using sh As Process = Process.Start(New ProcessStartInfo("sh", "-c """ & command & """") With {.UseShellExecute = False})
+            sh.WaitForExit()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub MagstripeThreeTracksGiveNameAddressNumberDatesAndBody()
         Dim track3 As String = "!!62704".PadRight(29) & "1510180BRNBLU"
-        Dim card As IdentificationCard = ParseCard("%ILSPRINGFIELD^LEE$ANN$MARIE^1 MAIN ST^?;636035123456789=2812199001159?+" & track3 & "?")
+        ' A leftover test file of the scanner's debugging does not replace a scan. Under Mono the
+        ' add-on's "c:\testid.txt" is a file of that very name in the working folder, read once a
+        ' folder "c:" is there too; System.IO would map the name to c:/testid.txt, so the shell
+        ' writes the file.
+        IO.Directory.CreateDirectory("c:")
+        InShell("printf %s '%WIMADISON^STONE$BOB^9 OAK AVE^?;636035987654321=2812200001159?' > 'c:\testid.txt'")
+        Dim card As IdentificationCard
+        Try
+            card = ParseCard("%ILSPRINGFIELD^LEE$ANN$MARIE^1 MAIN ST^?;636035123456789=2812199001159?+" & track3 & "?")
+        Finally
+            InShell("rm -r c: 'c:\testid.txt'")
+        End Try
 
         Assert.Equal(IdentificationCard.AuthType.MagStripe, card.EntryType)
         Assert.Equal("Ann", card.FirstName)
@@ -41,6 +58,9 @@ Public Class IdentificationCardTests
         Assert.Equal(New Date(1990, 1, 15), card.BirthDate)
         Assert.Equal(New Date(2028, 12, 15), card.ExpirationDate)
         Assert.Equal("F", card.Gender)
+
+        ' Without a readable birth date the card has no age, so no age check can pass on it.
+        Assert.Equal(0, ParseCard(data.Replace("DBB01151990" & vbLf, String.Empty)).CalculatedAge)
     End Sub
 
     <Fact>
@@ -50,6 +70,9 @@ Public Class IdentificationCardTests
         Assert.Equal("D55", manual.CardNumber)
         Assert.Equal(Date.MinValue, manual.ExpirationDate)
         Assert.Equal(New Date(2001, 3, 4), manual.BirthDate)
+
+        ' Born on 29 February, entered in a year without one.
+        Assert.InRange(ParseCard("MANUAL::" & New Date(2000, 2, 29).ToShortDateString & "||D56|").CalculatedAge, Date.Today.Year - 2001, Date.Today.Year - 2000)
 
         Dim override As IdentificationCard = ParseCard("OVERRIDE::")
         Assert.Equal(IdentificationCard.AuthType.Override, override.EntryType)
