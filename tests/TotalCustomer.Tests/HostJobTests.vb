@@ -168,11 +168,11 @@ Public Class HostJobTests
         second.SetFieldValue(Of Long)("BillToLookup", 3001)
         Assert.True(WaitFor(Function() second.GetFieldString("PrcLvlFormOnly") = "Custom price"))
         second.AddItem(Milk)
+        Assert.Equal("Custom price", second.GetFieldString("PrcLvlFormOnly"))
         second.Save()
         NewReceipt(service, 7003)
 
         Assert.Equal("true", CStr(service.Store.Customer(3001).Element("IsRewardsMember")))
-        Assert.Equal("Custom price", second.GetFieldString("PrcLvlFormOnly"))
     End Sub
 
 End Class
