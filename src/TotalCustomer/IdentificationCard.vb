@@ -582,17 +582,17 @@ Public Class IdentificationCard
                     _cardnumber = Mid(Track2Data, 7, InStr(Track2Data, "=") - 7)
                 End If
 
-                Dim Year As String = "20" & Mid(Track2Data, InStr(Track2Data, "=") + 1, 2)
-                Dim Month As String = Mid(Track2Data, InStr(Track2Data, "=") + 3, 2)
-                Dim Day As String = Mid(Track2Data, InStr(Track2Data, "=") + 5, 4)
-                Dim BirthYear As String
-                BirthYear = Mid(Track2Data, InStr(Track2Data, "=") + 9, 2)
-                Dim BirthMonth As String = Mid(Track2Data, InStr(Track2Data, "=") + 11, 2)
-                If BirthYear.Equals("99") Then BirthYear = Month
+                Dim ExpYear As String = "20" & Mid(Track2Data, InStr(Track2Data, "=") + 1, 2)
+                Dim ExpMonth As String = Mid(Track2Data, InStr(Track2Data, "=") + 3, 2)
+                Dim BirthYear As String = Mid(Track2Data, InStr(Track2Data, "=") + 5, 4)
+                Dim BirthMonth As String
+                BirthMonth = Mid(Track2Data, InStr(Track2Data, "=") + 9, 2)
+                Dim BirthDay As String = Mid(Track2Data, InStr(Track2Data, "=") + 11, 2)
+                If BirthMonth.Equals("99") Then BirthMonth = ExpMonth
 
 
-                If IsDate(Month & "/" & BirthMonth & "/" & Year) Then _expirationdate = CDate(Month & "/" & BirthMonth & "/" & Year)
-                If IsDate(BirthYear & "/" & BirthMonth & "/" & Day) Then _birthdate = CDate(BirthYear & "/" & BirthMonth & "/" & Day)
+                If IsDate(ExpMonth & "/" & BirthDay & "/" & ExpYear) Then _expirationdate = CDate(ExpMonth & "/" & BirthDay & "/" & ExpYear)
+                If IsDate(BirthMonth & "/" & BirthDay & "/" & BirthYear) Then _birthdate = CDate(BirthMonth & "/" & BirthDay & "/" & BirthYear)
             End If
 
             If Track3Data Is Nothing OrElse Track3Data.Length = 0 Or Track3Data = "E" Then
