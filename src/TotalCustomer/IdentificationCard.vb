@@ -286,10 +286,10 @@ Public Class IdentificationCard
     End Function
     Private Function ProcessManual(ByVal CardData As String, ByVal ManualRequiresExpiration As Boolean, ByVal ManualRequiresIDNo As Boolean) As Boolean
         Try
-            _birthdate = CDate(CardData.Split(CChar("|"))(0))
-            If IsDate(CardData.Split(CChar("|"))(1)) Then _expirationdate = CDate(CardData.Split(CChar("|"))(1))
-            _cardnumber = CardData.Split(CChar("|"))(2)
-            _Reason = CardData.Split(CChar("|"))(3)
+            _birthdate = CDate(CardData.Split("|"c)(0))
+            If IsDate(CardData.Split("|"c)(1)) Then _expirationdate = CDate(CardData.Split("|"c)(1))
+            _cardnumber = CardData.Split("|"c)(2)
+            _Reason = CardData.Split("|"c)(3)
             If (ManualRequiresExpiration AndAlso _expirationdate = Nothing) OrElse (ManualRequiresIDNo AndAlso _cardnumber = String.Empty) Then Return False
             _AuthType = AuthType.ManualEntry
             _isprocessed = True
@@ -434,7 +434,7 @@ Public Class IdentificationCard
     Private Function ProcessCaliforniaCardData(ByVal CardData As String) As Boolean
         Try
             'Expecting semicolon delimited data: card number, first, middle and last name, birth date, address, city, state and zip.
-            Dim Fields() As String = CardData.Split(CChar(";"))
+            Dim Fields() As String = CardData.Split(";"c)
             _cardnumber = Fields(2)
             _firstname = Fields(3)
             _middlename = Fields(4)
@@ -500,7 +500,7 @@ Public Class IdentificationCard
             Track3Data = Between(CardData, "#", "?", False)
             If Track3Data = Nothing Then Track3Data = Between(CardData, "+", "?", False)
 
-            Dim FieldArray() As String = If(Track1Data Is Nothing, New String() {}, Track1Data.Split(CType("^", Char)))
+            Dim FieldArray() As String = If(Track1Data Is Nothing, New String() {}, Track1Data.Split("^"c))
 
             If Track1Data Is Nothing OrElse Track1Data.Length = 0 Or Track1Data = "E" Then
                 _state = String.Empty
@@ -517,12 +517,12 @@ Public Class IdentificationCard
 
                 If FieldArray(1).Contains("$") Then
                     If Mid(FieldArray(1), Len(FieldArray(1))) = "$" Then
-                        _namearray = Mid(FieldArray(1), 1, Len(FieldArray(1)) - 1).Split(CType("$", Char))
+                        _namearray = Mid(FieldArray(1), 1, Len(FieldArray(1)) - 1).Split("$"c)
                     Else
-                        _namearray = FieldArray(1).Split(CType("$", Char))
+                        _namearray = FieldArray(1).Split("$"c)
                     End If
                 Else
-                    _namearray = FieldArray(1).Split(CType(" ", Char))
+                    _namearray = FieldArray(1).Split(" "c)
                 End If
 
 
@@ -575,9 +575,9 @@ Public Class IdentificationCard
                 _stateiso = Mid(Track2Data, 1, 6)
 
                 If _state.Equals("OH") Then
-                    _cardnumber = N2L(Mid(Track2Data, 7, 2)) & N2L(Mid(Track2Data, 9, 2)) & Mid(Track2Data, 11, 6)
+                    _cardnumber = NumberToLetter(Mid(Track2Data, 7, 2)) & NumberToLetter(Mid(Track2Data, 9, 2)) & Mid(Track2Data, 11, 6)
                 ElseIf _state.Equals("CA") Then
-                    _cardnumber = N2L(Mid(Track2Data, 7, 2)) & Mid(Track2Data, 9, 7)
+                    _cardnumber = NumberToLetter(Mid(Track2Data, 7, 2)) & Mid(Track2Data, 9, 7)
                 Else
                     _cardnumber = Mid(Track2Data, 7, InStr(Track2Data, "=") - 7)
                 End If
@@ -736,7 +736,7 @@ Public Class IdentificationCard
 
             Extract("DAA", _fullname)
 
-            _namearray = _fullname.Split(CType(",", Char))
+            _namearray = _fullname.Split(","c)
 
 
             If UBound(_namearray) = 3 Then
@@ -767,7 +767,7 @@ Public Class IdentificationCard
                 _lastname = _namearray(0)
                 _fullname = _firstname & " " & _lastname
             ElseIf UBound(_namearray) = 0 Then
-                _namearray = _fullname.Split(CType(" ", Char))
+                _namearray = _fullname.Split(" "c)
 
 
                 If UBound(_namearray) = 2 Then
@@ -952,8 +952,8 @@ Public Class IdentificationCard
 
             Extract("DCT", TempReturn)
             If TempReturn.Contains(" ") Then
-                _firstname = TempReturn.Split(CType(" ", Char))(0)
-                _middlename = TempReturn.Split(CType(" ", Char))(1)
+                _firstname = TempReturn.Split(" "c)(0)
+                _middlename = TempReturn.Split(" "c)(1)
             Else
                 _firstname = TempReturn
             End If
@@ -982,7 +982,7 @@ Public Class IdentificationCard
             If _fullname.Trim() = String.Empty Then
                 Extract("DAA", _fullname)
 
-                _namearray = _fullname.Split(CType(",", Char))
+                _namearray = _fullname.Split(","c)
 
 
                 If UBound(_namearray) = 3 Then
@@ -1013,7 +1013,7 @@ Public Class IdentificationCard
                     _lastname = _namearray(0)
                     _fullname = _firstname & " " & _lastname
                 ElseIf UBound(_namearray) = 0 Then
-                    _namearray = _fullname.Split(CType(" ", Char))
+                    _namearray = _fullname.Split(" "c)
 
 
                     If UBound(_namearray) = 2 Then
@@ -1196,8 +1196,8 @@ Public Class IdentificationCard
 
             Extract("DCT", TempReturn)
             If TempReturn.Contains(" ") Then
-                _firstname = TempReturn.Split(CType(" ", Char))(0)
-                _middlename = TempReturn.Split(CType(" ", Char))(1)
+                _firstname = TempReturn.Split(" "c)(0)
+                _middlename = TempReturn.Split(" "c)(1)
             Else
                 _firstname = TempReturn
             End If
@@ -1919,7 +1919,7 @@ Public Class IdentificationCard
     Public Function CountCharacter(ByVal value As String, ByVal str As String) As Integer
         Return value.Count(Function(c As Char) (c = str))
     End Function
-    Private Function N2L(ByVal Num As String) As String
+    Private Function NumberToLetter(ByVal Num As String) As String
         Try
 
 
@@ -1929,7 +1929,7 @@ Public Class IdentificationCard
 
             Return Mid("ABCDEFGHIJKLMNOPQRSTUVWXYZ", CInt(Num), 1)
         Catch ex As Exception
-            WriteLog("QBPOSAddon.IdentificationCard.N2L() --- " & ex.Message, APP_Common.POSLoggerSeverity.Error)
+            WriteLog("QBPOSAddon.IdentificationCard.NumberToLetter() --- " & ex.Message, APP_Common.POSLoggerSeverity.Error)
             Return String.Empty
         End Try
     End Function

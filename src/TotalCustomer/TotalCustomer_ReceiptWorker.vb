@@ -1502,7 +1502,7 @@ Public Class TotalCustomer_ReceiptWorker
     ''' </summary>
     Private Sub ExtractAgeRequirement(ByVal inTxtToSearch As String, ByVal inFlagTxt As String, ByRef outAgeRequired As Integer, ByRef outAgeExceptionRequired As Integer)
         Try
-            Dim strItemArray() As String = inTxtToSearch.Split(CType(" ", Char))
+            Dim strItemArray() As String = inTxtToSearch.Split(" "c)
             Dim word As String
             For Each word In strItemArray
                 If word.ToLower.Contains(inFlagTxt.ToLower) Then
