@@ -174,18 +174,18 @@ Module APP_Data
         Public Shared Function AgeVerificationHistory(ByVal inFilePath As String, inStartDate As Date, inEndDate As Date, OnlyInvalidScans As Boolean) As DataTable
             Try
 
-                Dim findTypeSB As New Text.StringBuilder
-                findTypeSB.Append("SELECT Idx, LicNum, DOB, DateScanned, SalesReceiptNumber ")
-                findTypeSB.Append("FROM AgeVerifications ")
+                Dim historySB As New Text.StringBuilder
+                historySB.Append("SELECT Idx, LicNum, DOB, DateScanned, SalesReceiptNumber ")
+                historySB.Append("FROM AgeVerifications ")
                 ' Both bounds use the "s" format so they compare as text with DateScanned. The
                 ' fraction is dropped, so a single day D gives DT00:00:00 to DT23:59:59, covering
                 ' the whole end day.
-                findTypeSB.Append("WHERE DateScanned >= '" & CDate(inStartDate.ToShortDateString & " 00:00:00.000 AM").ToString("s") & "' ")
-                findTypeSB.Append("AND DateScanned <= '" & CDate(inEndDate.ToShortDateString & " 11:59:59.999 PM").ToString("s") & "' ")
+                historySB.Append("WHERE DateScanned >= '" & CDate(inStartDate.ToShortDateString & " 00:00:00.000 AM").ToString("s") & "' ")
+                historySB.Append("AND DateScanned <= '" & CDate(inEndDate.ToShortDateString & " 11:59:59.999 PM").ToString("s") & "' ")
                 ' Sorted as text, since SalesReceiptNumber is a TEXT column.
-                findTypeSB.Append("ORDER BY SalesReceiptNumber")
+                historySB.Append("ORDER BY SalesReceiptNumber")
 
-                Dim sql As String = findTypeSB.ToString
+                Dim sql As String = historySB.ToString
 
                 Using result As New DataTable
 
@@ -204,12 +204,12 @@ Module APP_Data
                     If OnlyInvalidScans Then
                         ' Rows are collected first and removed afterward, because removing rows
                         ' while enumerating Rows invalidates the enumerator.
-                        Dim invalidScans As New Collection
+                        Dim validScans As New Collection
 
                         'Now, go find all the rows of customers who were 21 or older when scanned
                         For Each row As DataRow In result.Rows
 
-                            Dim DOByear As Integer
+                            Dim AgeAtScan As Integer
                             ' A DOB or DateScanned that will not convert to Date throws, and the
                             ' whole call returns an empty table.
                             Dim dtDOB As Date = row("DOB")
@@ -219,16 +219,16 @@ Module APP_Data
                             ' come that year. E.g. scanned 21 calendar years on but a week before
                             ' the birthday gives 20. AddYears moves a 29 February birthday to 28
                             ' February in a non-leap scan year, as the rejected sales report does.
-                            DOByear = dtDateScanned.Year - dtDOB.Year
-                            If dtDOB.AddYears(DOByear) > dtDateScanned Then DOByear -= 1
+                            AgeAtScan = dtDateScanned.Year - dtDOB.Year
+                            If dtDOB.AddYears(AgeAtScan) > dtDateScanned Then AgeAtScan -= 1
 
-                            If DOByear >= 21 Then
-                                invalidScans.Add(row)
+                            If AgeAtScan >= 21 Then
+                                validScans.Add(row)
                             End If
                         Next
 
                         'Remove those rows from the result
-                        For Each row As DataRow In invalidScans
+                        For Each row As DataRow In validScans
                             result.Rows.Remove(row)
                         Next
                     End If
@@ -363,16 +363,16 @@ Module APP_Data
 
         Private Shared Function CreateAgeVerificationsTable(ByVal inFilePath As String) As Boolean
             Try
-                Dim createReceiptTable As New Text.StringBuilder
+                Dim createTableSB As New Text.StringBuilder
                 ' No IF NOT EXISTS, so this fails if the table is already there. Callers reach it
                 ' only for a new file or after TableExists returns False. All columns are TEXT, so
                 ' date filters compare strings.
-                createReceiptTable.Append("CREATE TABLE AgeVerifications(Idx INTEGER PRIMARY KEY, CardData TEXT, Name TEXT, Address TEXT, City TEXT, State TEXT, StateISO TEXT, Zip TEXT, LicNum TEXT, ExpDate TEXT, DOB TEXT, Hair TEXT, Eyes TEXT, Height TEXT, Weight TEXT, DateScanned TEXT, SalesReceiptNumber TEXT)")
+                createTableSB.Append("CREATE TABLE AgeVerifications(Idx INTEGER PRIMARY KEY, CardData TEXT, Name TEXT, Address TEXT, City TEXT, State TEXT, StateISO TEXT, Zip TEXT, LicNum TEXT, ExpDate TEXT, DOB TEXT, Hair TEXT, Eyes TEXT, Height TEXT, Weight TEXT, DateScanned TEXT, SalesReceiptNumber TEXT)")
 
                 Using conn As SQLite.SQLiteConnection = New SQLite.SQLiteConnection(connStr(inFilePath))
                     conn.Open()
 
-                    Using cmd As SQLite.SQLiteCommand = New SQLite.SQLiteCommand(createReceiptTable.ToString, conn)
+                    Using cmd As SQLite.SQLiteCommand = New SQLite.SQLiteCommand(createTableSB.ToString, conn)
                         cmd.ExecuteNonQuery()
                     End Using
 
