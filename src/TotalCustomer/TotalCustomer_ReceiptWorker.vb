@@ -549,16 +549,16 @@ Public Class TotalCustomer_ReceiptWorker
                 'Has already been validated, exit sub
                 'Find parsing to see if it already has age verification "NEEDED" in the comment.
             End If
-            Dim g_ItemAgeNumber As Integer = 0
+            Dim ItemAgeRequired As Integer = 0
             ' Gives the age required for the selected line, 0 for none. The default branch applies
             ' GlobalAge to every item.
             Select Case APP_Config.cfgGet(APP_Globals.configFileFullPath, "AgeRestrictionDesignation").ToLower
                 Case "by item"
-                    g_ItemAgeNumber = DetermineItemAge(DocItems.SelectedItem)
+                    ItemAgeRequired = DetermineItemAge(DocItems.SelectedItem)
                 Case "by dept"
-                    g_ItemAgeNumber = DetermineDeptAge(DocItems.SelectedItem)
+                    ItemAgeRequired = DetermineDeptAge(DocItems.SelectedItem)
                 Case Else
-                    g_ItemAgeNumber = DetermineGlobalAge()
+                    ItemAgeRequired = DetermineGlobalAge()
             End Select
 
 
@@ -566,7 +566,7 @@ Public Class TotalCustomer_ReceiptWorker
             ' throws, and the Catch then skips the age check for this item.
             If APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnablePurchasingLimits") = True Then
 
-                Dim IsExceeded As Boolean = False
+                Dim IsLimited As Boolean = False
 
                 Select Case APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsDesignation").ToLower
                     Case "by item"
@@ -591,64 +591,64 @@ Public Class TotalCustomer_ReceiptWorker
 
                                 Case "starts with"
                                     If Text.ToLower.StartsWith(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsItemString").ToLower) Then
-                                        IsExceeded = True
+                                        IsLimited = True
                                     End If
                                 Case "contains"
 
                                     If Text.ToLower.Contains(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsItemString").ToLower) Then
-                                        IsExceeded = True
+                                        IsLimited = True
                                     End If
                                 Case "equals"
                                     If Text.ToLower = APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsItemString").ToLower Then
-                                        IsExceeded = True
+                                        IsLimited = True
                                     End If
                                 Case "ends with"
                                     If Text.ToLower.EndsWith(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsItemString").ToLower) Then
-                                        IsExceeded = True
+                                        IsLimited = True
                                     End If
                             End Select
                         End If
                     Case Else
                         ' Any other designation limits exactly the items that need an age check.
-                        If g_ItemAgeNumber > 0 Then
+                        If ItemAgeRequired > 0 Then
                             'they already have to be 21 so no need for purchasing limits right now, but may in the future so not skipping other designations.
-                            IsExceeded = True
+                            IsLimited = True
                         End If
                 End Select
 
-                Dim PromptVariable As MsgBoxResult
-                If IsExceeded = True Then
+                Dim OverrideAnswer As MsgBoxResult
+                If IsLimited = True Then
                     ' History is kept per customer, so a limited item needs one. The item is
                     ' removed and the age check skipped.
                     If posEntity.GetFieldValue(Of Long)("BillToCustSID") = 0 Then
                         _service.ShowMessage("Limited items require that a customer is selected first.")
                         DocItems.DeleteItem(DocItems.SelectedItem)
-                        g_ItemAgeNumber = 0
+                        ItemAgeRequired = 0
                         'Purchasing Limits already set to be same as ID, no need to chk
                     Else
                         ' Lines already overridden carry " *O" in Desc2 and are not checked again.
-                        ' Trim drops the leading space, so any "*O" in the text matches.
-                        If DocItems.SelectedItem.GetFieldString("Desc2") Is Nothing OrElse Not DocItems.SelectedItem.GetFieldString("Desc2").Contains(Trim(" *O")) Then
+                        ' The space is not part of the test, so any "*O" in the text matches.
+                        If DocItems.SelectedItem.GetFieldString("Desc2") Is Nothing OrElse Not DocItems.SelectedItem.GetFieldString("Desc2").Contains("*O") Then
 
                             Dim AllowOverride As Boolean = APP_Config.cfgGet(APP_Globals.configFileFullPath, "AllowOverrideLimitedPurchasing")
                             Dim LimitNumberExceeded As Boolean = False
-                            Dim SalesTimeLimit As Decimal = 0
+                            Dim PreviousSalesCount As Decimal = 0
                             Dim ReceiptCount As Decimal = 0
-                            Dim ReceiptRefundCount As Decimal = 0
+                            Dim OtherLinesCount As Decimal = 0
                             'Cashed in the membership number for the number of items limit.
 
                             If _ValidMembership = False AndAlso CBool(APP_Config.cfgGet(APP_Globals.configFileFullPath, "LimitToOnlyMembers")) Then
                                 LimitNumberExceeded = True
                                 If AllowOverride = True Then
-                                    PromptVariable = MsgBox("Purchase restricted items are only allowed to be sold to customers with valid memberships. Do you wish to sell it anyway?", MsgBoxStyle.YesNo, "Limited Purchasing")
+                                    OverrideAnswer = MsgBox("Purchase restricted items are only allowed to be sold to customers with valid memberships. Do you wish to sell it anyway?", MsgBoxStyle.YesNo, "Limited Purchasing")
                                 Else
                                     _service.ShowMessage("Purchase restricted items are only allowed to be sold to customers with valid memberships.")
-                                    PromptVariable = MsgBoxResult.No
+                                    OverrideAnswer = MsgBoxResult.No
                                 End If
                                 ' One above the limit makes the decline branch below delete the
                                 ' item instead of trimming its quantity. Example: limit 3 gives 4,
                                 ' which is above 3.
-                                SalesTimeLimit = CDec(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")) + 1
+                                PreviousSalesCount = CDec(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")) + 1
                                 'Ignore All other context for no membership, if the manager wants to scan in a barcode and override its reset to allow.
                                 'the manager may need to have the limited number entered more then they would like access to buy limited items.
                                 ' for no membership will be when a manager overrides for a customer without that sold memberships will need to pump up the number of allowed limited purchases
@@ -660,18 +660,18 @@ Public Class TotalCustomer_ReceiptWorker
 
                                     ' Net units of this item sold to this customer in the
                                     ' configured window, or -1000 when the query failed.
-                                    SalesTimeLimit = CheckForPreviousSale(DocItems.SelectedItem.GetFieldValue(Of Int64)("ItemSID"), posEntity.GetFieldValue(Of Int64)("BillToCustSID"), APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsTimeLength"))
+                                    PreviousSalesCount = CheckForPreviousSale(DocItems.SelectedItem.GetFieldValue(Of Int64)("ItemSID"), posEntity.GetFieldValue(Of Int64)("BillToCustSID"), APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsTimeLength"))
 
-                                    If SalesTimeLimit = -1000 Then
+                                    If PreviousSalesCount = -1000 Then
                                         _service.ShowMessage("Unknown issue calculating customer's previous sales, please contact Contoso Retail for support.")
                                         ' On failure history counts as 0, so only the lines on
                                         ' this receipt are limited.
-                                        SalesTimeLimit = 0
+                                        PreviousSalesCount = 0
                                     End If
 
                                     ' History alone at the limit is enough, and the receipt lines
                                     ' are not counted then.
-                                    If SalesTimeLimit >= CInt(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")) Then
+                                    If PreviousSalesCount >= CInt(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")) Then
                                         LimitNumberExceeded = True
 
                                     Else
@@ -679,7 +679,7 @@ Public Class TotalCustomer_ReceiptWorker
                                         For Each c As IPOSData In DocItems.Items
                                             If DocItems.SelectedItem.GetFieldValue(Of Int64)("ItemSID") = c.GetFieldValue(Of Int64)("ItemSID") Then
                                                 If DocItems.SelectedItem.GetFieldValue(Of Integer)("NaturalPos") <> c.GetFieldValue(Of Integer)("NaturalPos") Then
-                                                    ReceiptRefundCount += c.GetFieldValue(Of Double)("Qty")
+                                                    OtherLinesCount += c.GetFieldValue(Of Double)("Qty")
                                                 End If
                                                 ReceiptCount += c.GetFieldValue(Of Double)("Qty")
                                             End If
@@ -687,7 +687,7 @@ Public Class TotalCustomer_ReceiptWorker
 
                                         ' Example: limit 5, history 2 and receipt lines of 1 and 3
                                         ' give 2 + 4 = 6, which is over the limit.
-                                        If SalesTimeLimit + ReceiptCount > CDec(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")) Then
+                                        If PreviousSalesCount + ReceiptCount > CDec(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")) Then
                                             LimitNumberExceeded = True
                                         End If
                                     End If
@@ -695,28 +695,28 @@ Public Class TotalCustomer_ReceiptWorker
                                         'prompt for setting those on the receipt as a Kit.
 
                                         If AllowOverride = True Then
-                                            PromptVariable = MsgBox(String.Format("Purchasing Limit Exceeded for this customer. Previous puchase count is already at {0} ({1} on receipt). Do you wish to sell more anyway?", SalesTimeLimit, ReceiptCount), MsgBoxStyle.YesNo, "Limited Purchasing")
+                                            OverrideAnswer = MsgBox(String.Format("Purchasing Limit Exceeded for this customer. Previous puchase count is already at {0} ({1} on receipt). Do you wish to sell more anyway?", PreviousSalesCount, ReceiptCount), MsgBoxStyle.YesNo, "Limited Purchasing")
                                         Else
-                                            _service.ShowMessage(String.Format("Purchasing Limit Exceeded for this customer. Previous puchase count is already at {0} ({1} on receipt).", SalesTimeLimit, ReceiptCount))
-                                            PromptVariable = MsgBoxResult.No
+                                            _service.ShowMessage(String.Format("Purchasing Limit Exceeded for this customer. Previous puchase count is already at {0} ({1} on receipt).", PreviousSalesCount, ReceiptCount))
+                                            OverrideAnswer = MsgBoxResult.No
                                         End If
                                     End If
                                 End If
 
                             End If
                             If LimitNumberExceeded = True Then
-                                If PromptVariable = MsgBoxResult.No Then
+                                If OverrideAnswer = MsgBoxResult.No Then
                                     ' With history already at or above the limit, the line is
                                     ' deleted and the age check skipped.
-                                    If SalesTimeLimit >= CDec(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")) Then
+                                    If PreviousSalesCount >= CDec(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")) Then
                                         DocItems.DeleteItem(DocItems.SelectedItem)
-                                        g_ItemAgeNumber = 0
-                                    ElseIf SalesTimeLimit + ReceiptCount > CDec(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")) Then
+                                        ItemAgeRequired = 0
+                                    ElseIf PreviousSalesCount + ReceiptCount > CDec(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")) Then
                                         ' Trims the selected line to what the limit leaves after
                                         ' history and the other lines. Example: limit 5, history
                                         ' 2, another line of 1 and a selected line of 3 set the
                                         ' line to 5 - (2 + 1) = 2.
-                                        DocItems.SelectedItem.SetFieldValue(Of Double)("Qty", CDbl(CDec(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")) - (SalesTimeLimit + ReceiptRefundCount)))
+                                        DocItems.SelectedItem.SetFieldValue(Of Double)("Qty", CDbl(CDec(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")) - (PreviousSalesCount + OtherLinesCount)))
                                     End If
 
                                 Else
@@ -732,7 +732,7 @@ Public Class TotalCustomer_ReceiptWorker
 
             ' Runs with 0 when the line was deleted above, which skips the prompt. The global card
             ' is passed ByRef, so a scan made now is kept for the rest of the receipt.
-            ValidateAgeForCurrentItem(posEntity, g_ItemAgeNumber, APP_Globals.g_idcard)
+            ValidateAgeForCurrentItem(posEntity, ItemAgeRequired, APP_Globals.g_idcard)
 
         Catch ex As Exception
             WriteLog(" --- QBPOSAddon.ReceiptWorker.ReceiptItemCountChanged() --- " & ex.Message, APP_Common.POSLoggerSeverity.Error)
@@ -1030,8 +1030,8 @@ Public Class TotalCustomer_ReceiptWorker
             reqDoc.XmlResolver = Nothing
             ' Reset so the caller sees 0 when no receipt comes back.
             ReturnCustomerListID = 0
-            Dim NewMemberItemName As Long = LookUpItemListID(_service, APP_Config.cfgGet(APP_Globals.configFileFullPath, "NewMemberItemName"), "Service", "12")
-            Dim RenewalItemName As Long = LookUpItemListID(_service, APP_Config.cfgGet(APP_Globals.configFileFullPath, "RenewalItemName"), "Service", "12")
+            Dim NewMemberItemListID As Long = LookUpItemListID(_service, APP_Config.cfgGet(APP_Globals.configFileFullPath, "NewMemberItemName"), "Service", "12")
+            Dim RenewalItemListID As Long = LookUpItemListID(_service, APP_Config.cfgGet(APP_Globals.configFileFullPath, "RenewalItemName"), "Service", "12")
 
             Try
                 qBPOSResponse = _service.ProcessQBPOSXMLRequest(reqXML.ToString)
@@ -1089,7 +1089,7 @@ Public Class TotalCustomer_ReceiptWorker
                         ' A numeric Attribute counts as months per unit: attribute 12 and quantity
                         ' 2 give 24. Otherwise each unit is one month. MonthsToAdd is assigned,
                         ' not summed, so with several membership lines the last one decides.
-                        If CDbl(Line) = NewMemberItemName Or CDbl(Line) = RenewalItemName Then
+                        If CDbl(Line) = NewMemberItemListID Or CDbl(Line) = RenewalItemListID Then
                             If IsNumeric(IsNullXML(LineItemElement.SelectSingleNode("Attribute"), String.Empty)) Then
 
                                 MonthsToAdd = CDec(LineItemElement.SelectSingleNode("Attribute").InnerText.ToString) * CDec(LineItemElement.SelectSingleNode("Qty").InnerText.ToString)
@@ -1331,31 +1331,31 @@ Public Class TotalCustomer_ReceiptWorker
 
             Dim DeptTxtToSearch As String = String.Empty & DeptNameFromListID(ItemListID)
 
-            Dim FlagToSearch1 As String = String.Empty
-            Dim FlagToSearch2 As String = String.Empty
+            Dim DeptStringToSearch As String = String.Empty
+            Dim FlagToSearch As String = String.Empty
 
-            FlagToSearch1 = FlagToSearch1 & DeptTxtToSearch.ToLower
-            FlagToSearch2 = FlagToSearch2 & APP_Config.cfgGet(APP_Globals.configFileFullPath, "AgeDeptString").ToLower
+            DeptStringToSearch = DeptStringToSearch & DeptTxtToSearch.ToLower
+            FlagToSearch = FlagToSearch & APP_Config.cfgGet(APP_Globals.configFileFullPath, "AgeDeptString").ToLower
 
             Select Case APP_Config.cfgGet(APP_Globals.configFileFullPath, "AgeDeptComparator").ToLower
                 Case "starts with"
-                    If FlagToSearch1.StartsWith(FlagToSearch2) Then
-                        Call ExtractAgeRequirement(FlagToSearch1, FlagToSearch2, ValidatedAge, 18)
+                    If DeptStringToSearch.StartsWith(FlagToSearch) Then
+                        Call ExtractAgeRequirement(DeptStringToSearch, FlagToSearch, ValidatedAge, 18)
                     End If
 
                 Case "contains"
-                    If FlagToSearch1.Contains(FlagToSearch2.ToLower) Then
-                        Call ExtractAgeRequirement(FlagToSearch1, FlagToSearch2, ValidatedAge, 18)
+                    If DeptStringToSearch.Contains(FlagToSearch.ToLower) Then
+                        Call ExtractAgeRequirement(DeptStringToSearch, FlagToSearch, ValidatedAge, 18)
                     End If
 
                 Case "equals"
-                    If Mid(FlagToSearch1, 1, FlagToSearch1.Length - 2).ToLower.Equals(FlagToSearch2) Then
-                        Call ExtractAgeRequirement(FlagToSearch1, FlagToSearch2, ValidatedAge, 18)
+                    If Mid(DeptStringToSearch, 1, DeptStringToSearch.Length - 2).ToLower.Equals(FlagToSearch) Then
+                        Call ExtractAgeRequirement(DeptStringToSearch, FlagToSearch, ValidatedAge, 18)
                     End If
 
                 Case Else
-                    If Mid(FlagToSearch1, 1, FlagToSearch1.Length - 2).ToLower.EndsWith(FlagToSearch2) Then
-                        Call ExtractAgeRequirement(FlagToSearch1, FlagToSearch2, ValidatedAge, 18)
+                    If Mid(DeptStringToSearch, 1, DeptStringToSearch.Length - 2).ToLower.EndsWith(FlagToSearch) Then
+                        Call ExtractAgeRequirement(DeptStringToSearch, FlagToSearch, ValidatedAge, 18)
                     End If
             End Select
 
@@ -1540,8 +1540,8 @@ Public Class TotalCustomer_ReceiptWorker
         Dim AlreadyGotIDMessage As String = "ID has been scanned for this receipt."
         Dim AgeIsValid As Boolean
         Dim ExpirationIsValid As Boolean
-        Dim SoldNRAlreadyExists As Boolean
-        Dim CalculatedToSystemDateDifference As Boolean
+        Dim ExpiredCardAccepted As Boolean
+        Dim CardParsed As Boolean
 
         Dim CommentString As String
         Dim CommentSubString As String
@@ -1552,14 +1552,14 @@ Public Class TotalCustomer_ReceiptWorker
 
                 AgeIsValid = True 'True Until Proven False
                 ExpirationIsValid = True 'True Until Proven False
-                SoldNRAlreadyExists = True 'True Until Proven False
+                ExpiredCardAccepted = True 'True Until Proven False
                 ' Stays True unless ParseData returns False for a scan made in this call.
-                CalculatedToSystemDateDifference = True
+                CardParsed = True
 
                 'Has no saved Age ID On Receipt
                 If idcard Is Nothing Then
                     Dim IDWasFound As Boolean = False
-                    BlackoutHwnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, 4, 0, "", "")
+                    BlackoutHwnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
 
                     ' Repeats until the prompt leaves a non-empty g_cardstring that gives an age
                     ' above 0, or an entry that is not a magstripe read, such as manual, override
@@ -1579,7 +1579,7 @@ Public Class TotalCustomer_ReceiptWorker
                         'Had Background Thread to solve focus issue but since the QBPOS 12.0 update it no longer works and the prompt gets a waiting for thread message
                         If APP_Globals.g_cardstring.Length > 0 Then
                             idcard = New IdentificationCard
-                            CalculatedToSystemDateDifference = idcard.ParseData(APP_Globals.g_cardstring, CBool(APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresExpiration")), CBool(APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresIDNo")), False)
+                            CardParsed = idcard.ParseData(APP_Globals.g_cardstring, CBool(APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresExpiration")), CBool(APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresIDNo")), False)
                             If idcard.CalculatedAge > 0 Then
                                 IDWasFound = True
                             End If
@@ -1633,7 +1633,7 @@ Public Class TotalCustomer_ReceiptWorker
                 ' Only "always reject" makes an expired magstripe card remove the line. Any other
                 ' setting lets it pass.
                 If ((APP_Config.cfgGet(APP_Globals.configFileFullPath, "ExpiredCard").ToLower).Equals("always reject") = True) Then
-                    SoldNRAlreadyExists = False
+                    ExpiredCardAccepted = False
                 End If
 
 
@@ -1673,7 +1673,7 @@ Public Class TotalCustomer_ReceiptWorker
                             Else
                                 ' False only when the parse in this call failed. A card kept from
                                 ' earlier leaves it True.
-                                If CalculatedToSystemDateDifference = True Then
+                                If CardParsed = True Then
 
 
                                     _service.ShowMessage(String.Format("WARNING: Card information as entered does not meet the minimum age requirements for one or more item(s) on the receipt. Required Age:{0} Scanned Age:{1} Birth Date:{2} These items have been removed from the receipt.", inAgeRequired, idcard.CalculatedAge, idcard.BirthDate))
@@ -1694,8 +1694,8 @@ Public Class TotalCustomer_ReceiptWorker
                     End With
                 ElseIf ExpirationIsValid = False Then
                     If idcard.EntryType = IdentificationCard.AuthType.MagStripe Then
-                        ' SoldNRAlreadyExists is False only under "always reject".
-                        If SoldNRAlreadyExists = False Then
+                        ' ExpiredCardAccepted is False only under "always reject".
+                        If ExpiredCardAccepted = False Then
                             _service.ShowMessage("ERROR: The card entered has an invalid expiration date and has not been accepted as valid. Invalid items have been removed from the receipt.")
                             With CType(posEntity, IPOSDocumentItems)
                                 .DeleteItem(.SelectedItem)
