@@ -48,7 +48,7 @@ Public Class TotalCustomerReceiptButton
             If APP_Globals.LicenceIsValid AndAlso APP_Globals.IsEnabled AndAlso APP_Globals.useInstantCustomer AndAlso APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableInstantCustomer") Then
                 ' Blacks out the host window behind the modal prompt. It is removed at the end or
                 ' in the Catch.
-                s = Display.Blackout.POSShow(APP_Globals.POS_hWnd, 4, 0, "", "")
+                s = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
 
                 APP_Globals.InstantCustomerPrompt = New frmInstantCustomerPrompt
                 Display.CenterByHWND(APP_Globals.POS_hWnd, APP_Globals.InstantCustomerPrompt, False, 0)

@@ -36,7 +36,7 @@ Public Class TotalCustomer_Contact_ScanHandler : Implements IScanHandler
                         Else
                             If APP_Globals.g_idcard.LastName <> String.Empty Or
                                 APP_Globals.g_idcard.FullName <> String.Empty Then
-                                s = Display.Blackout.POSShow(APP_Globals.POS_hWnd, 4, 0, "", "")
+                                s = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
                                 Dim tmid As Long
                                 Dim tmp = APP_Common.PromptForCustomer(_service, tmid, APP_Globals.g_idcard, frmCustomerVendorMatch.FormType.SalesReceipt)
                                 Display.Blackout.Dispose(s, APP_Globals.POS_hWnd)
@@ -65,7 +65,7 @@ Public Class TotalCustomer_Contact_ScanHandler : Implements IScanHandler
                             If tmpIDCARD.ScannedCardData = APP_Globals.g_idcard.ScannedCardData Then
                                 If APP_Globals.g_idcard.LastName <> String.Empty Or
                                     APP_Globals.g_idcard.FullName <> String.Empty Then
-                                    s = Display.Blackout.POSShow(APP_Globals.POS_hWnd, 4, 0, "", "")
+                                    s = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
                                     Dim tmid As Long
                                     Dim tmp = APP_Common.PromptForCustomer(_service, tmid, APP_Globals.g_idcard, frmCustomerVendorMatch.FormType.SalesReceipt)
                                     Display.Blackout.Dispose(s, APP_Globals.POS_hWnd)

@@ -112,7 +112,7 @@ Friend Class frmGeneralOptions
     Private Sub btnDatafileBrowse_Click(sender As Object, e As EventArgs) Handles btnDatafileBrowse.Click
         Dim hWnd As IntPtr
         Try
-            hWnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, 4, 0, "", "")
+            hWnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
 
             ' txtDatafile holds the full file path, so the dialog opens in its parent folder when
             ' there is one and that folder exists.
@@ -151,7 +151,7 @@ Friend Class frmGeneralOptions
         Try
             ' The blackout wraps the message box and is released on both the normal and the error
             ' path.
-            hWnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, 4, 0, "", "")
+            hWnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
             MsgBox("Not yet available", vbOKOnly + vbApplicationModal, "Total Customer")
             Display.Blackout.Dispose(hWnd, APP_Globals.POS_hWnd)
             APP_Globals.SetupInterview.Select()
