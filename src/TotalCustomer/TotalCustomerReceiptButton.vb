@@ -39,16 +39,15 @@ Public Class TotalCustomerReceiptButton
     End Sub
 
     Public Sub Execute(parameter As Object) Implements IAccessPoint.Execute
-        Dim promptString As String = String.Empty
-        Dim s As IntPtr
+        Dim BlackoutHwnd As IntPtr
         ' Saved so g_cardstring can be restored whenever the new input is refused or anything
         ' fails.
-        Dim tmp As String = APP_Globals.g_cardstring
+        Dim SavedCardString As String = APP_Globals.g_cardstring
         Try
             If APP_Globals.LicenceIsValid AndAlso APP_Globals.IsEnabled AndAlso APP_Globals.useInstantCustomer AndAlso APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableInstantCustomer") Then
                 ' Blacks out the host window behind the modal prompt. It is removed at the end or
                 ' in the Catch.
-                s = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
+                BlackoutHwnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
 
                 APP_Globals.InstantCustomerPrompt = New frmInstantCustomerPrompt
                 Display.CenterByHWND(APP_Globals.POS_hWnd, APP_Globals.InstantCustomerPrompt, False, 0)
@@ -59,50 +58,50 @@ Public Class TotalCustomerReceiptButton
                 If APP_Globals.g_idcard Is Nothing Then
                     APP_Globals.g_idcard = New IdentificationCard
                     If APP_Globals.g_idcard.ParseData(APP_Globals.g_cardstring, APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresExpiration"), APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresIDNo"), False) Then
-                        Dim t As Long = 0
-                        ' t stays 0 when no customer is chosen. Only a nonzero value is written to
-                        ' BillToLookup.
-                        APP_Common.PromptForCustomer(_service, t, APP_Globals.g_idcard, frmCustomerVendorMatch.FormType.SalesReceipt)
-                        If t <> 0 Then
-                            APP_Globals._SalesReceiptEntity.SetFieldValue(Of Long)("BillToLookup", t)
+                        Dim CustomerListID As Long = 0
+                        ' CustomerListID stays 0 when no customer is chosen. Only a nonzero value is
+                        ' written to BillToLookup.
+                        APP_Common.PromptForCustomer(_service, CustomerListID, APP_Globals.g_idcard, frmCustomerVendorMatch.FormType.SalesReceipt)
+                        If CustomerListID <> 0 Then
+                            APP_Globals._SalesReceiptEntity.SetFieldValue(Of Long)("BillToLookup", CustomerListID)
                         End If
                     Else
-                        Dim tsb = New Text.StringBuilder()
-                        tsb.Append("Unable to parse a valid ID out of this scan/swipe. ")
-                        tsb.Append(vbCrLf)
-                        tsb.Append(APP_Globals.g_idcard.BuildErrorStringForMagStripe())
-                        tsb.Append("If you consistantly see this message from a single ID contact AlroLor support.")
+                        Dim ErrorMessage = New Text.StringBuilder()
+                        ErrorMessage.Append("Unable to parse a valid ID out of this scan/swipe. ")
+                        ErrorMessage.Append(vbCrLf)
+                        ErrorMessage.Append(APP_Globals.g_idcard.BuildErrorStringForMagStripe())
+                        ErrorMessage.Append("If you consistantly see this message from a single ID contact AlroLor support.")
 
-                        _service.ShowMessage(tsb.ToString())
+                        _service.ShowMessage(ErrorMessage.ToString())
                         ' Clearing the card after a failed parse lets the next scan or button
                         ' press start fresh.
                         APP_Globals.g_idcard = Nothing
                     End If
                 Else
-                    Dim tmpIDCARD As New IdentificationCard
-                    If tmpIDCARD.ParseData(APP_Globals.g_cardstring, APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresExpiration"), APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresIDNo"), False) Then
+                    Dim RescannedCard As New IdentificationCard
+                    If RescannedCard.ParseData(APP_Globals.g_cardstring, APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresExpiration"), APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresIDNo"), False) Then
                         ' Only the card already held for this receipt may be prompted again.
-                        If tmpIDCARD.ScannedCardData = APP_Globals.g_idcard.ScannedCardData Then
-                            Dim t As Long = 0
-                            APP_Common.PromptForCustomer(_service, t, APP_Globals.g_idcard, frmCustomerVendorMatch.FormType.SalesReceipt)
-                            If t <> 0 Then
-                                APP_Globals._SalesReceiptEntity.SetFieldValue(Of Long)("BillToLookup", t)
+                        If RescannedCard.ScannedCardData = APP_Globals.g_idcard.ScannedCardData Then
+                            Dim CustomerListID As Long = 0
+                            APP_Common.PromptForCustomer(_service, CustomerListID, APP_Globals.g_idcard, frmCustomerVendorMatch.FormType.SalesReceipt)
+                            If CustomerListID <> 0 Then
+                                APP_Globals._SalesReceiptEntity.SetFieldValue(Of Long)("BillToLookup", CustomerListID)
                             End If
                         Else
                             _service.ShowMessage("Id already scanned for this receipt")
                             ' Restores the held card's string, so a later "same card" comparison
                             ' still matches it.
-                            APP_Globals.g_cardstring = tmp
+                            APP_Globals.g_cardstring = SavedCardString
                         End If
                     Else
-                        APP_Globals.g_cardstring = tmp
-                        Dim tsb = New Text.StringBuilder()
-                        tsb.Append("Unable to parse a valid ID out of this scan/swipe. ")
-                        tsb.Append(vbCrLf)
-                        tsb.Append(tmpIDCARD.BuildErrorStringForMagStripe())
-                        tsb.Append("If you consistantly see this message from a single ID contact AlroLor support.")
+                        APP_Globals.g_cardstring = SavedCardString
+                        Dim ErrorMessage = New Text.StringBuilder()
+                        ErrorMessage.Append("Unable to parse a valid ID out of this scan/swipe. ")
+                        ErrorMessage.Append(vbCrLf)
+                        ErrorMessage.Append(RescannedCard.BuildErrorStringForMagStripe())
+                        ErrorMessage.Append("If you consistantly see this message from a single ID contact AlroLor support.")
 
-                        _service.ShowMessage(tsb.ToString())
+                        _service.ShowMessage(ErrorMessage.ToString())
                     End If
 
                 End If
@@ -115,19 +114,19 @@ Public Class TotalCustomerReceiptButton
                     _service.ShowMessage("There seems to be a problem with your License to use Ability Total Customer. Please uninstall the addon or contact ability If you feel this message is in error.")
                 End If
 
-                APP_Globals.g_cardstring = tmp
+                APP_Globals.g_cardstring = SavedCardString
 
             End If
             If APP_Globals.InstantCustomerPrompt IsNot Nothing Then APP_Globals.InstantCustomerPrompt.Dispose()
-            Display.Blackout.Dispose(s, APP_Globals.POS_hWnd)
+            Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
         Catch ex As Exception
             APP_Common.WriteLog(" --- QBPOSAddon.TotalCustomerReceiptButton.Execute() --- " & ex.Message, APP_Common.POSLoggerSeverity.Error)
-            APP_Globals.g_cardstring = tmp
+            APP_Globals.g_cardstring = SavedCardString
             If APP_Globals.InstantCustomerPrompt IsNot Nothing Then
                 APP_Globals.InstantCustomerPrompt.Dispose()
             End If
-            ' s is still IntPtr.Zero if the failure came before POSShow.
-            Display.Blackout.Dispose(s, APP_Globals.POS_hWnd)
+            ' BlackoutHwnd is still IntPtr.Zero if the failure came before POSShow.
+            Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
 
         End Try
     End Sub

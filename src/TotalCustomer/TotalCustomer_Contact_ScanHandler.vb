@@ -17,10 +17,10 @@ Public Class TotalCustomer_Contact_ScanHandler : Implements IScanHandler
         ' A parsed card with no last or full name reaches no Return, so the scan is swallowed with
         ' this empty string.
         HandleScan = ""
-        Dim s As IntPtr
+        Dim BlackoutHwnd As IntPtr
         Try
             If APP_Globals.LicenceIsValid AndAlso APP_Globals.IsEnabled AndAlso APP_Globals.useInstantCustomer AndAlso APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableInstantCustomer") Then
-                Dim tmpIDCARD As New IdentificationCard
+                Dim RescannedCard As New IdentificationCard
 
 
                 ' No card is held yet for this receipt. The scan becomes the current card string
@@ -36,11 +36,11 @@ Public Class TotalCustomer_Contact_ScanHandler : Implements IScanHandler
                         Else
                             If APP_Globals.g_idcard.LastName <> String.Empty Or
                                 APP_Globals.g_idcard.FullName <> String.Empty Then
-                                s = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
-                                Dim tmid As Long
-                                Dim tmp = APP_Common.PromptForCustomer(_service, tmid, APP_Globals.g_idcard, frmCustomerVendorMatch.FormType.SalesReceipt)
-                                Display.Blackout.Dispose(s, APP_Globals.POS_hWnd)
-                                Return tmp
+                                BlackoutHwnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
+                                Dim CustomerListID As Long
+                                Dim CustomerID = APP_Common.PromptForCustomer(_service, CustomerListID, APP_Globals.g_idcard, frmCustomerVendorMatch.FormType.SalesReceipt)
+                                Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
+                                Return CustomerID
 
                             End If
 
@@ -54,7 +54,7 @@ Public Class TotalCustomer_Contact_ScanHandler : Implements IScanHandler
 
                     End If
                 Else
-                    If tmpIDCARD.ParseData(scan, APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresExpiration"), APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresIDNo"), True) Then
+                    If RescannedCard.ParseData(scan, APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresExpiration"), APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresIDNo"), True) Then
                         If APP_Globals.g_cardstring = "cancel" Then
                             APP_Globals.g_idcard = Nothing
                             Return String.Empty
@@ -62,14 +62,14 @@ Public Class TotalCustomer_Contact_ScanHandler : Implements IScanHandler
 
                             ' Only a rescan of the held card re-opens the prompt. Any other ID is
                             ' refused for this receipt.
-                            If tmpIDCARD.ScannedCardData = APP_Globals.g_idcard.ScannedCardData Then
+                            If RescannedCard.ScannedCardData = APP_Globals.g_idcard.ScannedCardData Then
                                 If APP_Globals.g_idcard.LastName <> String.Empty Or
                                     APP_Globals.g_idcard.FullName <> String.Empty Then
-                                    s = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
-                                    Dim tmid As Long
-                                    Dim tmp = APP_Common.PromptForCustomer(_service, tmid, APP_Globals.g_idcard, frmCustomerVendorMatch.FormType.SalesReceipt)
-                                    Display.Blackout.Dispose(s, APP_Globals.POS_hWnd)
-                                    Return tmp
+                                    BlackoutHwnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
+                                    Dim CustomerListID As Long
+                                    Dim CustomerID = APP_Common.PromptForCustomer(_service, CustomerListID, APP_Globals.g_idcard, frmCustomerVendorMatch.FormType.SalesReceipt)
+                                    Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
+                                    Return CustomerID
 
                                 End If
 
@@ -98,7 +98,7 @@ Public Class TotalCustomer_Contact_ScanHandler : Implements IScanHandler
             ' This log tag is the same as the item handler's, so log entries do not show which
             ' handler failed.
             APP_Common.WriteLog(" --- QBPOSAddon.ScanHandler.HandleScan() --- " & ex.Message, APP_Common.POSLoggerSeverity.Error)
-            Display.Blackout.Dispose(s, APP_Globals.POS_hWnd)
+            Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
             Return scan
 
         End Try

@@ -202,7 +202,7 @@ Public Class TotalCustomer_SideSettingsButton
     End Sub
 
     Private Sub ShowSetupInterview(ByVal sender As Object, ByVal e As EventArgs)
-        Dim hDummy As IntPtr
+        Dim BlackoutHwnd As IntPtr
         Try
             ' Takes the foreground window again, because the POS window may have changed since
             ' load.
@@ -212,7 +212,7 @@ Public Class TotalCustomer_SideSettingsButton
             If _service IsNot Nothing Then
 
                 'BlackOut
-                hDummy = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "Total Customer App", "Set up Screen")
+                BlackoutHwnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "Total Customer App", "Set up Screen")
 
                 'Form/s
                 APP_Globals.SetupInterview = New frmSetupInterview
@@ -222,12 +222,12 @@ Public Class TotalCustomer_SideSettingsButton
                 APP_Globals.SetupInterview.ShowDialog()
 
                 'Dispose Blackout
-                Display.Blackout.Dispose(hDummy, APP_Globals.POS_hWnd)
+                Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
             End If
         Catch ex As Exception
             APP_Common.WriteLog(" --- QBPOSAddon.SideSettingsButton.ShowSetupInterview() --- " & ex.Message, APP_Common.POSLoggerSeverity.Error)
             ' Removes the blackout on error so it does not stay over the POS window.
-            Display.Blackout.Dispose(hDummy, APP_Globals.POS_hWnd)
+            Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
         End Try
     End Sub
 
@@ -256,7 +256,7 @@ Public Class TotalCustomer_SideSettingsButton
 #Region "Windows Interaction"
 
     Private Sub initTIMER_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles initTIMER.Tick
-        Dim hDummy As IntPtr
+        Dim BlackoutHwnd As IntPtr
         Try
             ' Until the licence is valid and the service has been imported, the timer keeps
             ' ticking every second. The Enabled check skips any tick that arrives after the timer
@@ -271,7 +271,7 @@ Public Class TotalCustomer_SideSettingsButton
                 If _service IsNot Nothing Then
 
                     'BlackOut
-                    hDummy = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
+                    BlackoutHwnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
 
                     'Form/s
                     APP_Globals.SetupInterview = New frmSetupInterview
@@ -281,7 +281,7 @@ Public Class TotalCustomer_SideSettingsButton
                     APP_Globals.SetupInterview.ShowDialog()
 
                     'Dispose Blackout
-                    Display.Blackout.Dispose(hDummy, APP_Globals.POS_hWnd)
+                    Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
                 End If
 
                 ' Disposing the timer after the wizard closes means the first-run wizard opens at
@@ -290,7 +290,7 @@ Public Class TotalCustomer_SideSettingsButton
                 initTIMER = Nothing
             End If
         Catch ex As Exception
-            Display.Blackout.Dispose(hDummy, APP_Globals.POS_hWnd)
+            Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
             APP_Common.WriteLog(" --- QBPOSAddon.SideSettingsButton.initTIMER_Tick() --- " & ex.Message, APP_Common.POSLoggerSeverity.Error)
         End Try
     End Sub

@@ -182,11 +182,11 @@ Public Class TotalCustomer_Item_ScanHandler
         ' Paths that reach no Return, such as a parsed card with no name, return this empty string
         ' and consume the scan.
         HandleScan = ""
-        Dim s As IntPtr
+        Dim BlackoutHwnd As IntPtr
         Try
             ' If any of these gates is off, the scan passes through untouched.
             If APP_Globals.LicenceIsValid AndAlso APP_Globals.IsEnabled AndAlso APP_Globals.useInstantCustomer AndAlso APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableInstantCustomer") Then
-                Dim tmpIDCARD As New IdentificationCard
+                Dim RescannedCard As New IdentificationCard
 
                 ' g_idcard is shared with the contact scan handler and the Scan ID button. While
                 ' it is set, only a rescan of the same card is accepted.
@@ -201,11 +201,11 @@ Public Class TotalCustomer_Item_ScanHandler
                         Else
                             If APP_Globals.g_idcard.LastName <> String.Empty Or
                                 APP_Globals.g_idcard.FullName <> String.Empty Then
-                                s = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
-                                Dim tmid As Long
-                                Dim tmp = APP_Common.PromptForCustomer(_service, tmid, APP_Globals.g_idcard, frmCustomerVendorMatch.FormType.SalesReceipt)
-                                Display.Blackout.Dispose(s, APP_Globals.POS_hWnd)
-                                Return tmp
+                                BlackoutHwnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
+                                Dim CustomerListID As Long
+                                Dim CustomerID = APP_Common.PromptForCustomer(_service, CustomerListID, APP_Globals.g_idcard, frmCustomerVendorMatch.FormType.SalesReceipt)
+                                Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
+                                Return CustomerID
 
 
                             End If
@@ -219,21 +219,21 @@ Public Class TotalCustomer_Item_ScanHandler
 
                     End If
                 Else
-                    If tmpIDCARD.ParseData(scan, APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresExpiration"), APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresIDNo"), True) Then
+                    If RescannedCard.ParseData(scan, APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresExpiration"), APP_Config.cfgGet(APP_Globals.configFileFullPath, "ManualAgeRequiresIDNo"), True) Then
                         If APP_Globals.g_cardstring = "cancel" Then
                             APP_Globals.g_idcard = Nothing
                             Return String.Empty
                         Else
                             ' The same card re-opens the customer prompt. A different card is
                             ' rejected and swallowed.
-                            If tmpIDCARD.ScannedCardData = APP_Globals.g_idcard.ScannedCardData Then
+                            If RescannedCard.ScannedCardData = APP_Globals.g_idcard.ScannedCardData Then
                                 If APP_Globals.g_idcard.LastName <> String.Empty Or
                                     APP_Globals.g_idcard.FullName <> String.Empty Then
-                                    s = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
-                                    Dim tmid As Long
-                                    Dim tmp = APP_Common.PromptForCustomer(_service, tmid, APP_Globals.g_idcard, frmCustomerVendorMatch.FormType.SalesReceipt)
-                                    Display.Blackout.Dispose(s, APP_Globals.POS_hWnd)
-                                    Return tmp
+                                    BlackoutHwnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
+                                    Dim CustomerListID As Long
+                                    Dim CustomerID = APP_Common.PromptForCustomer(_service, CustomerListID, APP_Globals.g_idcard, frmCustomerVendorMatch.FormType.SalesReceipt)
+                                    Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
+                                    Return CustomerID
 
                                 End If
                             Else
@@ -253,8 +253,8 @@ Public Class TotalCustomer_Item_ScanHandler
             End If
         Catch ex As Exception
             APP_Common.WriteLog(" --- QBPOSAddon.ScanHandler.HandleScan() --- " & ex.Message, APP_Common.POSLoggerSeverity.Error)
-            ' s is still IntPtr.Zero if the failure came before POSShow.
-            Display.Blackout.Dispose(s, APP_Globals.POS_hWnd)
+            ' BlackoutHwnd is still IntPtr.Zero if the failure came before POSShow.
+            Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
             Return scan
         End Try
     End Function

@@ -110,9 +110,9 @@ Friend Class frmGeneralOptions
     End Sub
 
     Private Sub btnDatafileBrowse_Click(sender As Object, e As EventArgs) Handles btnDatafileBrowse.Click
-        Dim hWnd As IntPtr
+        Dim BlackoutHwnd As IntPtr
         Try
-            hWnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
+            BlackoutHwnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
 
             ' txtDatafile holds the full file path, so the dialog opens in its parent folder when
             ' there is one and that folder exists.
@@ -137,27 +137,27 @@ Friend Class frmGeneralOptions
 
             ' The blackout opened above is released on both the normal and the error path, and
             ' focus goes back to SetupInterview.
-            Display.Blackout.Dispose(hWnd, APP_Globals.POS_hWnd)
+            Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
             APP_Globals.SetupInterview.Select()
         Catch ex As System.Exception
             APP_Common.WriteLog("TotalCustomer.frmGeneralOptions.btnDatafileBrowse_Click() " & ex.Message, APP_Common.POSLoggerSeverity.Error)
-            Display.Blackout.Dispose(hWnd, APP_Globals.POS_hWnd)
+            Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
             APP_Globals.SetupInterview.Select()
         End Try
     End Sub
 
     Private Sub btnDataBackupSettings_Click(sender As Object, e As EventArgs) Handles btnDataBackupSettings.Click
-        Dim hWnd As IntPtr
+        Dim BlackoutHwnd As IntPtr
         Try
             ' The blackout wraps the message box and is released on both the normal and the error
             ' path.
-            hWnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
+            BlackoutHwnd = Display.Blackout.POSShow(APP_Globals.POS_hWnd, Display.Blackout.BlackOutOpacity.Med, 0, "", "")
             MsgBox("Not yet available", vbOKOnly + vbApplicationModal, "Total Customer")
-            Display.Blackout.Dispose(hWnd, APP_Globals.POS_hWnd)
+            Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
             APP_Globals.SetupInterview.Select()
         Catch ex As System.Exception
             APP_Common.WriteLog("TotalCustomer.frmGeneralOptions.btnDataBackupSettings_Click() " & ex.Message, APP_Common.POSLoggerSeverity.Error)
-            Display.Blackout.Dispose(hWnd, APP_Globals.POS_hWnd)
+            Display.Blackout.Dispose(BlackoutHwnd, APP_Globals.POS_hWnd)
             APP_Globals.SetupInterview.Select()
         End Try
     End Sub
