@@ -183,7 +183,7 @@ Module APP_CommonQBPOSCalls
     ''' <remarks></remarks>
     Public Function AddCutomerRecordFromCardScan(ByRef _service As IPOSService, ByRef ChosenRecord As Ability.Objects.obj_Customer, SavePersonalData As String) As Boolean
         Try
-            Dim newicecream As Ability.Objects.obj_Customer = Nothing
+            Dim NewCustomer As Ability.Objects.obj_Customer = Nothing
             Dim RequestXML As New StringBuilder
             RequestXML.Append("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""3.0""?><QBPOSXML><QBPOSXMLMsgsRq onError=""stopOnError""><CustomerAddRq requestID=""12345""><CustomerAdd>")
             RequestXML.AppendFormat("<EMail>{0}</EMail>", EscapeXmlText(ChosenRecord.EMail))
@@ -202,12 +202,12 @@ Module APP_CommonQBPOSCalls
             resp2.LoadXml(_service.ProcessQBPOSXMLRequest(RequestXML.ToString))
 
             Dim CustomerCardNodes As XmlNodeList = resp2.SelectNodes("//QBPOSXML/QBPOSXMLMsgsRs/CustomerAddRs/CustomerRet")
-            ' Exactly one CustomerRet is expected. Otherwise newicecream stays Nothing, so the
+            ' Exactly one CustomerRet is expected. Otherwise NewCustomer stays Nothing, so the
             ' line that copies CustomFields throws, and the function logs the error and returns
             ' False.
             If CustomerCardNodes.Count = 1 Then
                 For Each xndCustomer As XmlNode In CustomerCardNodes
-                    newicecream = New obj_Customer(xndCustomer, "Customer")
+                    NewCustomer = New obj_Customer(xndCustomer, "Customer")
                 Next
             Else
                 MsgBox("Error Parseing Return Data from QBPOS on customer Add")
@@ -218,13 +218,13 @@ Module APP_CommonQBPOSCalls
                 Dim answer As MsgBoxResult = MsgBoxResult.Yes
                 If SavePersonalData.ToLower = "prompt to save" Then answer = MsgBox("Would you like to record personal data from this scan?", MsgBoxStyle.YesNo, "Northgate Retail Total Customer")
                 If answer = MsgBoxResult.Yes Then
-                    UpdatePersonalDataFields(_service, newicecream.ListID, ChosenRecord.CustomFields, "Customer")
+                    UpdatePersonalDataFields(_service, NewCustomer.ListID, ChosenRecord.CustomFields, "Customer")
                 End If
             End If
-            newicecream.CustomFields = ChosenRecord.CustomFields
+            NewCustomer.CustomFields = ChosenRecord.CustomFields
             ' ByRef hands the caller the record QBPOS created, carrying the scan's custom fields,
             ' in place of the record that was passed in.
-            ChosenRecord = newicecream
+            ChosenRecord = NewCustomer
             Return True
         Catch ex As Exception
             WriteLog("QBPOSAddon.ScanHandler.AddCutomerRecordFromCardScan() --- " & ex.Message, APP_Common.POSLoggerSeverity.Error)
