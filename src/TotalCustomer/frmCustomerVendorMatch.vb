@@ -222,16 +222,16 @@ Public Class frmCustomerVendorMatch
             ' with an empty value so the record has the full field list.
             For Each od As obj_CustomFields In CustomField
                 Select Case od.FieldName
-                    Case cfgGet(configFileFullPath, "CalculatedAgeFieldName") : customer.CustomFields.Add(New obj_CustomFields(CStr(od.FieldName), _idcard.CalculatedAge.ToString))
-                    Case cfgGet(configFileFullPath, "ExpirationDateFieldName") : customer.CustomFields.Add(New obj_CustomFields(CStr(od.FieldName), _idcard.ExpirationDate.ToShortDateString))
-                    Case cfgGet(configFileFullPath, "CardNumberFieldName") : customer.CustomFields.Add(New obj_CustomFields(CStr(od.FieldName), _idcard.CardNumber))
-                    Case cfgGet(configFileFullPath, "BirthDateFieldName") : customer.CustomFields.Add(New obj_CustomFields(CStr(od.FieldName), _idcard.BirthDate.ToShortDateString))
-                    Case cfgGet(configFileFullPath, "EyesFieldName") : customer.CustomFields.Add(New obj_CustomFields(CStr(od.FieldName), _idcard.Eyes))
-                    Case cfgGet(configFileFullPath, "GenderFieldName") : customer.CustomFields.Add(New obj_CustomFields(CStr(od.FieldName), _idcard.Gender))
-                    Case cfgGet(configFileFullPath, "HairFieldName") : customer.CustomFields.Add(New obj_CustomFields(CStr(od.FieldName), _idcard.Hair))
-                    Case cfgGet(configFileFullPath, "HeightFieldName") : customer.CustomFields.Add(New obj_CustomFields(CStr(od.FieldName), _idcard.Height))
-                    Case cfgGet(configFileFullPath, "WeightFieldName") : customer.CustomFields.Add(New obj_CustomFields(CStr(od.FieldName), _idcard.Weight))
-                    Case Else : customer.CustomFields.Add(New obj_CustomFields(CStr(od.FieldName), String.Empty))
+                    Case cfgGet(configFileFullPath, "CalculatedAgeFieldName") : customer.CustomFields.Add(New obj_CustomFields(od.FieldName, _idcard.CalculatedAge.ToString))
+                    Case cfgGet(configFileFullPath, "ExpirationDateFieldName") : customer.CustomFields.Add(New obj_CustomFields(od.FieldName, _idcard.ExpirationDate.ToShortDateString))
+                    Case cfgGet(configFileFullPath, "CardNumberFieldName") : customer.CustomFields.Add(New obj_CustomFields(od.FieldName, _idcard.CardNumber))
+                    Case cfgGet(configFileFullPath, "BirthDateFieldName") : customer.CustomFields.Add(New obj_CustomFields(od.FieldName, _idcard.BirthDate.ToShortDateString))
+                    Case cfgGet(configFileFullPath, "EyesFieldName") : customer.CustomFields.Add(New obj_CustomFields(od.FieldName, _idcard.Eyes))
+                    Case cfgGet(configFileFullPath, "GenderFieldName") : customer.CustomFields.Add(New obj_CustomFields(od.FieldName, _idcard.Gender))
+                    Case cfgGet(configFileFullPath, "HairFieldName") : customer.CustomFields.Add(New obj_CustomFields(od.FieldName, _idcard.Hair))
+                    Case cfgGet(configFileFullPath, "HeightFieldName") : customer.CustomFields.Add(New obj_CustomFields(od.FieldName, _idcard.Height))
+                    Case cfgGet(configFileFullPath, "WeightFieldName") : customer.CustomFields.Add(New obj_CustomFields(od.FieldName, _idcard.Weight))
+                    Case Else : customer.CustomFields.Add(New obj_CustomFields(od.FieldName, String.Empty))
                 End Select
             Next
         End If
@@ -334,7 +334,6 @@ Public Class frmCustomerVendorMatch
                     ' The first customer's custom fields become the template for CustomField.
                     ' Later customers do not change it.
                     If CustomField Is Nothing Then
-                        CustomField = New Collection
                         CustomField = customer.CustomFields
                     End If
                     lbRecords.Items.Add(customer)

@@ -34,8 +34,8 @@ Public Class frmEditCustomer
             For Each _udf As Ability.Objects.obj_CustomFields In Me.Customer.CustomFields
                 Select Case _Count
                     Case 0
-                        Me.lblUDF1.Text = CStr(_udf.FieldName)
-                        Me.txtUDF1.Text = CStr(_udf.FieldValue)
+                        Me.lblUDF1.Text = _udf.FieldName
+                        Me.txtUDF1.Text = _udf.FieldValue
                         Me.lblUDF1.Visible = True
                         Me.txtUDF1.Visible = True
                         ' A field whose name contains a space is shown read-only. Its text is
@@ -44,48 +44,48 @@ Public Class frmEditCustomer
                             Me.txtUDF1.Enabled = False
                         End If
                     Case 1
-                        Me.lblUDF2.Text = CStr(_udf.FieldName)
-                        Me.txtUDF2.Text = CStr(_udf.FieldValue)
+                        Me.lblUDF2.Text = _udf.FieldName
+                        Me.txtUDF2.Text = _udf.FieldValue
                         Me.lblUDF2.Visible = True
                         Me.txtUDF2.Visible = True
                         If Me.lblUDF2.Text.Contains(" ") = True Then
                             Me.txtUDF2.Enabled = False
                         End If
                     Case 2
-                        Me.lblUDF3.Text = CStr(_udf.FieldName)
-                        Me.txtUDF3.Text = CStr(_udf.FieldValue)
+                        Me.lblUDF3.Text = _udf.FieldName
+                        Me.txtUDF3.Text = _udf.FieldValue
                         Me.lblUDF3.Visible = True
                         Me.txtUDF3.Visible = True
                         If Me.lblUDF3.Text.Contains(" ") = True Then
                             Me.txtUDF3.Enabled = False
                         End If
                     Case 3
-                        Me.lblUDF4.Text = CStr(_udf.FieldName)
-                        Me.txtUDF4.Text = CStr(_udf.FieldValue)
+                        Me.lblUDF4.Text = _udf.FieldName
+                        Me.txtUDF4.Text = _udf.FieldValue
                         Me.lblUDF4.Visible = True
                         Me.txtUDF4.Visible = True
                         If Me.lblUDF4.Text.Contains(" ") = True Then
                             Me.txtUDF4.Enabled = False
                         End If
                     Case 4
-                        Me.lblUDF5.Text = CStr(_udf.FieldName)
-                        Me.txtUDF5.Text = CStr(_udf.FieldValue)
+                        Me.lblUDF5.Text = _udf.FieldName
+                        Me.txtUDF5.Text = _udf.FieldValue
                         Me.lblUDF5.Visible = True
                         Me.txtUDF5.Visible = True
                         If Me.lblUDF5.Text.Contains(" ") = True Then
                             Me.txtUDF5.Enabled = False
                         End If
                     Case 5
-                        Me.lblUDF6.Text = CStr(_udf.FieldName)
-                        Me.txtUDF6.Text = CStr(_udf.FieldValue)
+                        Me.lblUDF6.Text = _udf.FieldName
+                        Me.txtUDF6.Text = _udf.FieldValue
                         Me.lblUDF6.Visible = True
                         Me.txtUDF6.Visible = True
                         If Me.lblUDF6.Text.Contains(" ") = True Then
                             Me.txtUDF6.Enabled = False
                         End If
                     Case 6
-                        Me.lblUDF7.Text = CStr(_udf.FieldName)
-                        Me.txtUDF7.Text = CStr(_udf.FieldValue)
+                        Me.lblUDF7.Text = _udf.FieldName
+                        Me.txtUDF7.Text = _udf.FieldValue
                         Me.lblUDF7.Visible = True
                         Me.txtUDF7.Visible = True
                         If Me.lblUDF7.Text.Contains(" ") = True Then

@@ -106,7 +106,7 @@ Public Class frmPurchasingLimits
             ' With no selection, SelectedItem is Nothing and the key is saved empty.
             APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsItemField", CStr(cbField.SelectedItem))
             APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsItemComparator", CStr(cbComparator.SelectedItem))
-            APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsItemString", txtString.Text.ToString)
+            APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsItemString", txtString.Text)
 
             APP_Config.cfgSet(APP_Globals.configFileFullPath, "EnableLimitNumber", chkEnableLimitNumber.Checked)
             APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber", cbLimitNumber.Value.ToString)

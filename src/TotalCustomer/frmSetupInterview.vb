@@ -594,19 +594,19 @@ Friend Class frmSetupInterview
             ' A list with no selection compares as "".
             If APP_Globals.AgeVerificationOptions IsNot Nothing Then
                 If AgeVerificationOptions.rbByItem.Checked Then
-                    If Not cfgGet(configFileFullPath, "AgeRestrictionDesignation").Equals(String.Concat(String.Empty, "By Item")) OrElse Not String.Concat(String.Empty, AgeVerificationOptions.cbField.SelectedItem).Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "AgeItemField"))) OrElse Not String.Concat(String.Empty, AgeVerificationOptions.cbComparator.SelectedItem).Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "AgeItemComparator"))) OrElse Not AgeVerificationOptions.txtString.Text.Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "AgeItemString"))) Then
+                    If Not cfgGet(configFileFullPath, "AgeRestrictionDesignation").Equals("By Item") OrElse Not String.Concat(String.Empty, AgeVerificationOptions.cbField.SelectedItem).Equals(cfgGet(configFileFullPath, "AgeItemField")) OrElse Not String.Concat(String.Empty, AgeVerificationOptions.cbComparator.SelectedItem).Equals(cfgGet(configFileFullPath, "AgeItemComparator")) OrElse Not AgeVerificationOptions.txtString.Text.Equals(cfgGet(configFileFullPath, "AgeItemString")) Then
                         UnsavedChanges = True
                         Exit Sub
                     End If
                 ElseIf AgeVerificationOptions.rbByDept.Checked Then
                     ' By Dept has no field choice, so only the designation, comparator and string
                     ' are compared.
-                    If Not cfgGet(configFileFullPath, "AgeRestrictionDesignation").Equals(String.Concat(String.Empty, "By Dept")) OrElse Not String.Concat(String.Empty, AgeVerificationOptions.cbComparator.SelectedItem).Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "AgeDeptComparator"))) OrElse Not AgeVerificationOptions.txtString.Text.Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "AgeDeptString"))) Then
+                    If Not cfgGet(configFileFullPath, "AgeRestrictionDesignation").Equals("By Dept") OrElse Not String.Concat(String.Empty, AgeVerificationOptions.cbComparator.SelectedItem).Equals(cfgGet(configFileFullPath, "AgeDeptComparator")) OrElse Not AgeVerificationOptions.txtString.Text.Equals(cfgGet(configFileFullPath, "AgeDeptString")) Then
                         UnsavedChanges = True
                         Exit Sub
                     End If
                 Else
-                    If Not cfgGet(configFileFullPath, "AgeRestrictionDesignation").Equals(String.Concat(String.Empty, "All Items")) OrElse Not AgeVerificationOptions.txtString.Text.Equals(String.Concat(String.Empty, cfgGet(configFileFullPath, "GlobalAge"))) Then
+                    If Not cfgGet(configFileFullPath, "AgeRestrictionDesignation").Equals("All Items") OrElse Not AgeVerificationOptions.txtString.Text.Equals(cfgGet(configFileFullPath, "GlobalAge")) Then
                         UnsavedChanges = True
                         Exit Sub
                     End If
