@@ -38,7 +38,7 @@ Partial Class frmMembershipOptions
         Me.txtValidCustomerIDMinLength = New System.Windows.Forms.TextBox()
         Me.lbltxtValidCustomerIDLength = New System.Windows.Forms.Label()
         Me.chkValidateCustomerID = New System.Windows.Forms.CheckBox()
-        Me.opBlockItemsAdds = New System.Windows.Forms.RadioButton()
+        Me.optBlockItemAdds = New System.Windows.Forms.RadioButton()
         Me.txtMembershipExpDateFieldName = New System.Windows.Forms.TextBox()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.optEnforceDate = New System.Windows.Forms.RadioButton()
@@ -75,7 +75,7 @@ Partial Class frmMembershipOptions
         Me.GroupBox2.Controls.Add(Me.txtValidCustomerIDMinLength)
         Me.GroupBox2.Controls.Add(Me.lbltxtValidCustomerIDLength)
         Me.GroupBox2.Controls.Add(Me.chkValidateCustomerID)
-        Me.GroupBox2.Controls.Add(Me.opBlockItemsAdds)
+        Me.GroupBox2.Controls.Add(Me.optBlockItemAdds)
         Me.GroupBox2.Controls.Add(Me.txtMembershipExpDateFieldName)
         Me.GroupBox2.Controls.Add(Me.Label1)
         Me.GroupBox2.Controls.Add(Me.optEnforceDate)
@@ -236,17 +236,17 @@ Partial Class frmMembershipOptions
         Me.chkValidateCustomerID.Text = "Prompt To Replace Invalid Customer ID"
         Me.chkValidateCustomerID.UseVisualStyleBackColor = True
         '
-        'opBlockItemsAdds
+        'optBlockItemAdds
         '
-        Me.opBlockItemsAdds.AutoSize = True
-        Me.opBlockItemsAdds.Location = New System.Drawing.Point(130, 200)
-        Me.opBlockItemsAdds.Margin = New System.Windows.Forms.Padding(6)
-        Me.opBlockItemsAdds.Name = "opBlockItemsAdds"
-        Me.opBlockItemsAdds.Size = New System.Drawing.Size(737, 29)
-        Me.opBlockItemsAdds.TabIndex = 9
-        Me.opBlockItemsAdds.TabStop = True
-        Me.opBlockItemsAdds.Text = "Warn and block items from be added to the receipt until date is corrected"
-        Me.opBlockItemsAdds.UseVisualStyleBackColor = True
+        Me.optBlockItemAdds.AutoSize = True
+        Me.optBlockItemAdds.Location = New System.Drawing.Point(130, 200)
+        Me.optBlockItemAdds.Margin = New System.Windows.Forms.Padding(6)
+        Me.optBlockItemAdds.Name = "optBlockItemAdds"
+        Me.optBlockItemAdds.Size = New System.Drawing.Size(737, 29)
+        Me.optBlockItemAdds.TabIndex = 9
+        Me.optBlockItemAdds.TabStop = True
+        Me.optBlockItemAdds.Text = "Warn and block items from be added to the receipt until date is corrected"
+        Me.optBlockItemAdds.UseVisualStyleBackColor = True
         '
         'txtMembershipExpDateFieldName
         '
@@ -428,7 +428,7 @@ Partial Class frmMembershipOptions
     Friend WithEvents txtValidCustomerIDMinLength As System.Windows.Forms.TextBox
     Friend WithEvents lbltxtValidCustomerIDLength As System.Windows.Forms.Label
     Friend WithEvents chkValidateCustomerID As System.Windows.Forms.CheckBox
-    Friend WithEvents opBlockItemsAdds As System.Windows.Forms.RadioButton
+    Friend WithEvents optBlockItemAdds As System.Windows.Forms.RadioButton
     Friend WithEvents chkPromptForRenewal As System.Windows.Forms.CheckBox
     Friend WithEvents chkOnlyAllowMembersRewards As System.Windows.Forms.CheckBox
     Friend WithEvents txtNewMemberItemName As System.Windows.Forms.TextBox

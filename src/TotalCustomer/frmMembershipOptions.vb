@@ -43,7 +43,7 @@ Class frmMembershipOptions
             ' means block item adds. WarnOnly True with BlockItemAdds False means warn only.
             If APP_Config.cfgGet(APP_Globals.configFileFullPath, "MembershipWarnOnly") = "True" Then
                 If APP_Config.cfgGet(APP_Globals.configFileFullPath, "MembershipBlockItemAdds") = "True" Then
-                    opBlockItemsAdds.Checked = True
+                    optBlockItemAdds.Checked = True
                 Else
                     optWarnOnly.Checked = True
                 End If
@@ -78,7 +78,7 @@ Class frmMembershipOptions
             If optWarnOnly.Checked Then
                 APP_Config.cfgSet(APP_Globals.configFileFullPath, "MembershipWarnOnly", CStr(True))
                 APP_Config.cfgSet(APP_Globals.configFileFullPath, "MembershipBlockItemAdds", CStr(False))
-            ElseIf opBlockItemsAdds.Checked Then
+            ElseIf optBlockItemAdds.Checked Then
                 APP_Config.cfgSet(APP_Globals.configFileFullPath, "MembershipWarnOnly", CStr(True))
                 APP_Config.cfgSet(APP_Globals.configFileFullPath, "MembershipBlockItemAdds", CStr(True))
             Else

@@ -33,12 +33,12 @@ Partial Class frmPurchasingLimits
         Me.chkAllowOverrideLimitedPurchasing = New System.Windows.Forms.CheckBox()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.cbLimitTimeFrame = New System.Windows.Forms.ComboBox()
-        Me.cbLimitNumber = New System.Windows.Forms.NumericUpDown()
+        Me.nudLimitNumber = New System.Windows.Forms.NumericUpDown()
         Me.chkEnableLimitNumber = New System.Windows.Forms.CheckBox()
         Me.chkLimitToOnlyMembers = New System.Windows.Forms.CheckBox()
         Me.GroupBox1.SuspendLayout()
         Me.GroupBox2.SuspendLayout()
-        CType(Me.cbLimitNumber, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.nudLimitNumber, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'GroupBox1
@@ -120,7 +120,7 @@ Partial Class frmPurchasingLimits
         Me.GroupBox2.Controls.Add(Me.chkEnableLimitNumber)
         Me.GroupBox2.Controls.Add(Me.Label2)
         Me.GroupBox2.Controls.Add(Me.cbLimitTimeFrame)
-        Me.GroupBox2.Controls.Add(Me.cbLimitNumber)
+        Me.GroupBox2.Controls.Add(Me.nudLimitNumber)
         Me.GroupBox2.Location = New System.Drawing.Point(12, 167)
         Me.GroupBox2.Name = "GroupBox2"
         Me.GroupBox2.Size = New System.Drawing.Size(516, 95)
@@ -156,12 +156,12 @@ Partial Class frmPurchasingLimits
         Me.cbLimitTimeFrame.Size = New System.Drawing.Size(83, 21)
         Me.cbLimitTimeFrame.TabIndex = 25
         '
-        'cbLimitNumber
+        'nudLimitNumber
         '
-        Me.cbLimitNumber.Location = New System.Drawing.Point(195, 26)
-        Me.cbLimitNumber.Name = "cbLimitNumber"
-        Me.cbLimitNumber.Size = New System.Drawing.Size(37, 20)
-        Me.cbLimitNumber.TabIndex = 26
+        Me.nudLimitNumber.Location = New System.Drawing.Point(195, 26)
+        Me.nudLimitNumber.Name = "nudLimitNumber"
+        Me.nudLimitNumber.Size = New System.Drawing.Size(37, 20)
+        Me.nudLimitNumber.TabIndex = 26
         '
         'chkEnableLimitNumber
         '
@@ -201,7 +201,7 @@ Partial Class frmPurchasingLimits
         Me.GroupBox1.PerformLayout()
         Me.GroupBox2.ResumeLayout(False)
         Me.GroupBox2.PerformLayout()
-        CType(Me.cbLimitNumber, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.nudLimitNumber, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -217,7 +217,7 @@ Partial Class frmPurchasingLimits
     Friend WithEvents chkEnableLimitNumber As System.Windows.Forms.CheckBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents cbLimitTimeFrame As System.Windows.Forms.ComboBox
-    Friend WithEvents cbLimitNumber As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudLimitNumber As System.Windows.Forms.NumericUpDown
     Friend WithEvents chkAllowOverrideLimitedPurchasing As System.Windows.Forms.CheckBox
     Friend WithEvents chkLimitToOnlyMembers As System.Windows.Forms.CheckBox
 End Class

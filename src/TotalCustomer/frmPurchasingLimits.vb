@@ -81,7 +81,7 @@ Public Class frmPurchasingLimits
             chkEnableLimitNumber.Checked = (APP_Config.cfgGet(APP_Globals.configFileFullPath, "EnableLimitNumber") = "True")
             ' The control keeps its default range of 0 to 100, so a stored number outside it is
             ' shown at the nearest end of it.
-            cbLimitNumber.Value = Math.Min(Math.Max(Val(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")), cbLimitNumber.Minimum), cbLimitNumber.Maximum)
+            nudLimitNumber.Value = Math.Min(Math.Max(Val(APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber")), nudLimitNumber.Minimum), nudLimitNumber.Maximum)
             If APP_Config.cfgGet(APP_Globals.configFileFullPath, "PurchasingLimitsTimeLength").Equals(String.Empty) Then
                 cbLimitTimeFrame.SelectedIndex = 0
             Else
@@ -109,7 +109,7 @@ Public Class frmPurchasingLimits
             APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsItemString", txtString.Text)
 
             APP_Config.cfgSet(APP_Globals.configFileFullPath, "EnableLimitNumber", chkEnableLimitNumber.Checked)
-            APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber", cbLimitNumber.Value.ToString)
+            APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsNumber", nudLimitNumber.Value.ToString)
             APP_Config.cfgSet(APP_Globals.configFileFullPath, "PurchasingLimitsTimeLength", CStr(cbLimitTimeFrame.SelectedItem))
 
             APP_Config.cfgSet(APP_Globals.configFileFullPath, "LimitToOnlyMembers", chkLimitToOnlyMembers.Checked)

@@ -83,7 +83,7 @@ Public Class StartUpTests
                       "PurchasingLimitsDesignation", "Age Limited Items", "PurchasingLimitsItemComparator", "")
         SetupInterview = New frmSetupInterview
         SetupInterview.Show()
-        PurchasingLimits.cbLimitNumber.Value = 5
+        PurchasingLimits.nudLimitNumber.Value = 5
         SetupInterview.btnSave.PerformClick()
 
         Assert.True(SetupInterview.IsDisposed)
