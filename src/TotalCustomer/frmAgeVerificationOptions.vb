@@ -3,12 +3,12 @@ Partial Friend Class frmAgeVerificationOptions
     ''' Matches the designer position of txtString, next to cbComparator, used when items or
     ''' departments carry a text marker.
     ''' </summary>
-    Private rtLoc As New Point(288, 171)
+    Private MarkerTextLocation As New Point(288, 171)
     ''' <summary>
     ''' Used in "All Items" mode, where txtString sits alone under lblGlobalAge and holds the global
     ''' age.
     ''' </summary>
-    Private ltLoc As New Point(198, 186)
+    Private GlobalAgeTextLocation As New Point(198, 186)
 
 
     Private Sub frmAgeVerificationOptions_Disposed(sender As Object, e As System.EventArgs) Handles Me.Disposed
@@ -56,7 +56,7 @@ Partial Friend Class frmAgeVerificationOptions
                 End If
 
                 txtString.Text = cfgGet(configFileFullPath, "AgeItemString")
-                txtString.Location = rtLoc
+                txtString.Location = MarkerTextLocation
                 lblHow.Text = "Age Restricted Items are designated how:"
                 lblGlobalAge.Visible = False
                 txtString.TextAlign = HorizontalAlignment.Right
@@ -88,7 +88,7 @@ Partial Friend Class frmAgeVerificationOptions
                     cbComparator.SelectedItem = cfgGet(configFileFullPath, "AgeDeptComparator")
                 End If
                 txtString.Text = cfgGet(configFileFullPath, "AgeDeptString")
-                txtString.Location = rtLoc
+                txtString.Location = MarkerTextLocation
                 lblHow.Text = "Age Restricted Depts are designated how:"
                 lblGlobalAge.Visible = False
                 txtString.TextAlign = HorizontalAlignment.Right
@@ -113,7 +113,7 @@ Partial Friend Class frmAgeVerificationOptions
                 cbComparator.Items.Clear()
                 cbComparator.Visible = False
                 txtString.Text = cfgGet(configFileFullPath, "GlobalAge")
-                txtString.Location = ltLoc
+                txtString.Location = GlobalAgeTextLocation
                 lblHow.Text = String.Empty
                 lblGlobalAge.Visible = True
                 txtString.TextAlign = HorizontalAlignment.Left
