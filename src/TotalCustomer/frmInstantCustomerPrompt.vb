@@ -13,7 +13,6 @@ Class frmInstantCustomerPrompt
 
     Private _EndOfScan As Boolean = False
     Dim tokenSource As System.Threading.CancellationTokenSource
-    Dim ct As System.Threading.CancellationToken
     ''' <summary>
     ''' Runs on a worker thread, checking every 100 ms, and sets _EndOfScan once no key has arrived
     ''' for more than ScanPromptTimeout ms. With 400 ms and a last key at t=0, the end is seen on
@@ -86,7 +85,6 @@ Class frmInstantCustomerPrompt
             If _timerTask Is Nothing Then
                 lblDirections.Text = "Processing Card Data..."
                 tokenSource = New System.Threading.CancellationTokenSource()
-                ct = tokenSource.Token
                 _timerTask = Task.Factory.StartNew(timerTaskAction, tokenSource.Token)
                 _timer.Interval = 200
                 _timer.Enabled = True
@@ -115,7 +113,7 @@ Class frmInstantCustomerPrompt
     ''' The worker only sets a flag. This UI-thread timer, running every 200 ms, hands the string
     ''' over and closes the form. The total delay is at most the timeout plus 100 ms plus 200 ms.
     ''' </summary>
-    Private Sub myTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _timer.Tick
+    Private Sub _timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _timer.Tick
         Try
             If _EndOfScan Then
                 APP_Globals.g_cardstring = ScanString.ToString()
@@ -123,7 +121,7 @@ Class frmInstantCustomerPrompt
             End If
 
         Catch ex As Exception
-            WriteLog("TotalCustomer.frmInstantCustomerPrompt.myTimer_Tick() " + ex.Message, POSLoggerSeverity.Error)
+            WriteLog("TotalCustomer.frmInstantCustomerPrompt._timer_Tick() " + ex.Message, POSLoggerSeverity.Error)
         End Try
     End Sub
 
