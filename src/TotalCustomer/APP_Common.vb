@@ -227,7 +227,6 @@ Module APP_Common
 
     Public Function PromptForCustomer(ByRef _POSservice As Intuit.RSG.AddonContracts.Host.IPOSService, ByRef CustomerListID As Long, idcard As IdentificationCard, ByVal origin As frmCustomerVendorMatch.FormType) As String
 
-        Dim MatchingRecs As New Collection
         Dim myReturn As String
         Dim myXMLReturn As Xml.XmlDocument = Nothing
 

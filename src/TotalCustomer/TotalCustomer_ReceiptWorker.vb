@@ -1127,7 +1127,6 @@ Public Class TotalCustomer_ReceiptWorker
             Dim inRetCode As Integer = 0
             Dim ReturnListID As Long = 0
 
-            reqXML = New StringBuilder
             reqXML.Append("<?xml version=""1.0"" encoding=""UTF-8""?><?qbposxml version=""3.0""?>")
             reqXML.Append("<QBPOSXML><QBPOSXMLMsgsRq onError = ""stopOnError"">")
             reqXML.AppendFormat("<ItemInventoryQueryRq><Desc1Filter><MatchStringCriterion>Equal</MatchStringCriterion><Desc1>{0}</Desc1></Desc1Filter>", ItemName)
@@ -1275,13 +1274,13 @@ Public Class TotalCustomer_ReceiptWorker
             If SelectedItem.GetFieldString(ItemDelineator) Is Nothing Then
                 ItemStringToSearch = String.Empty
             Else
-                ItemStringToSearch = ItemStringToSearch & SelectedItem.GetFieldString(ItemDelineator).ToLower
+                ItemStringToSearch = SelectedItem.GetFieldString(ItemDelineator).ToLower
             End If
 
 
             If ItemStringToSearch <> String.Empty Then
 
-                FlagToSearch = FlagToSearch & APP_Config.cfgGet(APP_Globals.configFileFullPath, "AgeItemString").ToLower
+                FlagToSearch = APP_Config.cfgGet(APP_Globals.configFileFullPath, "AgeItemString").ToLower
 
                 Select Case APP_Config.cfgGet(APP_Globals.configFileFullPath, "AgeItemComparator")
                     Case "Starts With"
@@ -1329,13 +1328,13 @@ Public Class TotalCustomer_ReceiptWorker
 
             Dim ItemListID As Long = SelectedItem.GetFieldValue(Of Long)("ItemSID")
 
-            Dim DeptTxtToSearch As String = String.Empty & DeptNameFromListID(ItemListID)
+            Dim DeptTxtToSearch As String = DeptNameFromListID(ItemListID)
 
             Dim DeptStringToSearch As String = String.Empty
             Dim FlagToSearch As String = String.Empty
 
-            DeptStringToSearch = DeptStringToSearch & DeptTxtToSearch.ToLower
-            FlagToSearch = FlagToSearch & APP_Config.cfgGet(APP_Globals.configFileFullPath, "AgeDeptString").ToLower
+            DeptStringToSearch = DeptTxtToSearch.ToLower
+            FlagToSearch = APP_Config.cfgGet(APP_Globals.configFileFullPath, "AgeDeptString").ToLower
 
             Select Case APP_Config.cfgGet(APP_Globals.configFileFullPath, "AgeDeptComparator").ToLower
                 Case "starts with"
