@@ -183,7 +183,7 @@ Module APP_Common
         ' string.
         If incoming Is Nothing Then Return NullReturnValue
 
-        Return incoming.InnerText.ToString()
+        Return incoming.InnerText
     End Function
 
     Public Function FormatTextDate(ByVal incoming As Date, ByVal includeTime As Boolean) As String

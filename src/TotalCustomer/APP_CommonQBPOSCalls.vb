@@ -251,7 +251,7 @@ Module APP_CommonQBPOSCalls
             GenericAddPersonalDataRqstXML.Append("</QBPOSXMLMsgsRq></QBPOSXML>")
             For Each CustomField As obj_CustomFields In CustomerRecordCustomFields
                 ' Fields whose name contains a space are skipped without notice.
-                If Not CustomField.FieldName.ToString.Contains(" ") Then
+                If Not CustomField.FieldName.Contains(" ") Then
                     ' An exception stops the remaining fields and returns False. Fields already
                     ' sent stay written.
                     _service.ProcessQBPOSXMLRequest(String.Format(GenericAddPersonalDataRqstXML.ToString, EscapeXmlText(CustomerListID), EscapeXmlText(CustomField.FieldName), EscapeXmlText(CustomField.FieldValue)))

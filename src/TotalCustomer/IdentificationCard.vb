@@ -242,9 +242,9 @@ Public Class IdentificationCard
             objReader.Dispose()
             Dim Lines() = allText.Split(vbCr)
             For linecounter = 0 To (Lines.Length - 1)
-                If Lines(linecounter).ToString.Trim <> String.Empty Then
-                    If CardData.ToLower.Contains(Lines(linecounter).ToString.Trim.ToLower) Then
-                        ResultsString &= Lines(linecounter).ToString.Trim & " "
+                If Lines(linecounter).Trim <> String.Empty Then
+                    If CardData.ToLower.Contains(Lines(linecounter).Trim.ToLower) Then
+                        ResultsString &= Lines(linecounter).Trim & " "
                     End If
                 End If
             Next

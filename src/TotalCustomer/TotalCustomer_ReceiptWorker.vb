@@ -828,7 +828,7 @@ Public Class TotalCustomer_ReceiptWorker
 
                 LineItemList = SalesReceiptElement.SelectNodes("SalesReceiptItemRet")
                 For Each LineItemElement In LineItemList
-                    Line = LineItemElement.SelectSingleNode("ListID").InnerText.ToString
+                    Line = LineItemElement.SelectSingleNode("ListID").InnerText
 
                     If CLng(Line) = ItemSID Then
                         If IsNullXML(SalesReceiptElement.SelectSingleNode("SalesReceiptType"), String.Empty) = "Sales" Then
@@ -1084,7 +1084,7 @@ Public Class TotalCustomer_ReceiptWorker
                     LineItemList = SalesReceiptElement.SelectNodes("SalesReceiptItemRet")
 
                     For Each LineItemElement In LineItemList
-                        Line = LineItemElement.SelectSingleNode("ListID").InnerText.ToString
+                        Line = LineItemElement.SelectSingleNode("ListID").InnerText
 
                         ' A numeric Attribute counts as months per unit: attribute 12 and quantity
                         ' 2 give 24. Otherwise each unit is one month. MonthsToAdd is assigned,
@@ -1092,9 +1092,9 @@ Public Class TotalCustomer_ReceiptWorker
                         If CDbl(Line) = NewMemberItemListID Or CDbl(Line) = RenewalItemListID Then
                             If IsNumeric(IsNullXML(LineItemElement.SelectSingleNode("Attribute"), String.Empty)) Then
 
-                                MonthsToAdd = CDec(LineItemElement.SelectSingleNode("Attribute").InnerText.ToString) * CDec(LineItemElement.SelectSingleNode("Qty").InnerText.ToString)
+                                MonthsToAdd = CDec(LineItemElement.SelectSingleNode("Attribute").InnerText) * CDec(LineItemElement.SelectSingleNode("Qty").InnerText)
                             Else
-                                MonthsToAdd = CDec(LineItemElement.SelectSingleNode("Qty").InnerText.ToString)
+                                MonthsToAdd = CDec(LineItemElement.SelectSingleNode("Qty").InnerText)
                             End If
                         End If
 
